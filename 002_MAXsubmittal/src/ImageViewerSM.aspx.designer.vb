@@ -1,0 +1,24 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class ImageViewerSM
+
+    '''<summary>
+    '''hypPreviewImageLarge control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents hypPreviewImageLarge As Global.System.Web.UI.WebControls.HyperLink
+
+    '''<summary>
+    '''imgPreviewImage control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents imgPreviewImage As Global.System.Web.UI.WebControls.Image
+End Class
