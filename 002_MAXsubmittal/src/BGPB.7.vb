@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports ADODB
 Imports System.Web.HttpUtility
-Imports Interop.MXINGTOPDFLib
 
 
 Partial Public Class BGPB

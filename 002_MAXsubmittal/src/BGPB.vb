@@ -8,6 +8,17 @@ Partial Public Class BGPB
     Private SQLDatabaseName As String = "REPsubmittal"
     Public ProjectID As String
 
+    Public Enum mPackageType
+        CanSewage = 1
+        Dual = 2
+        Triplex = 3
+    End Enum
+
+    Public Enum mPumpConfiguration
+        Vertical = 0
+        Horizontal = 1
+    End Enum
+
 #Region " Drawing Generation "
     Sub GeneratePressureBoosterSubmittal(ByRef MXPAD As MAXPAD10, ByVal OutputType As Globals.GraphicsOutputType, ByVal GenerateThumbnailImage As Boolean)
         'used to generate images, catalogs, drawings...etc

@@ -9,6 +9,12 @@ Partial Public Class BRAMELIX
     Private SQLDatabaseName As String = "REPsubmittal"
     Public ProjectID As String
 
+    Public Enum PumpPackage
+        ePBPackageTypeSubmersible = 1
+        ePBPackageTypeDuplex = 2
+        ePBPackageTypeTriplex = 3
+    End Enum
+
 #Region "Methods"
 
     ''' <summary>

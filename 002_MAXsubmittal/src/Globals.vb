@@ -119,4 +119,38 @@ Public Class Globals
     Public Const prop_PB_VOLTAGE = "PB_VOLTAGE"
     Public Const prop_PROJECT_ID = "PROJECT_ID"
 
+    'assembly IDs of qryAssemblyParts (BRAMELIX passes 52 and 55 at the same point)
+    Public Enum ACCESS_COL
+        Relief_VLV = 52
+        SS_FLG_V = 55
+    End Enum
+
+End Class
+
+''' <summary>
+''' Drawing constants of the BG package code: directions are the same strings as Globals.dir*.
+''' </summary>
+Public Class FT
+    Public Class Directions
+        Public Const NORTH As String = Globals.dirNORTH
+        Public Const EAST As String = Globals.dirEAST
+        Public Const SOUTH As String = Globals.dirSOUTH
+        Public Const WEST As String = Globals.dirWEST
+    End Class
+
+    Public Enum Rotaions
+        N000 = 0
+    End Enum
+
+    Public Enum PackageType
+        BP1 = 1
+        BP2 = 2
+        BP3 = 3
+    End Enum
+End Class
+
+''' <summary>
+''' Entity attributes of a pad drawing; BGPB declares variables of it and uses none of them.
+''' </summary>
+Public Class MXAttributes
 End Class

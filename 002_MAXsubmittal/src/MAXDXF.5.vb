@@ -6,7 +6,7 @@ Partial Public Class MAXDXF
     ''' current_insert_handle holds the handle of the latest insert; DXFadd_block_record reads it
     ''' for its BLKREFS link.
     ''' </summary>
-    Public layer_tbl_handle, blkrec_tbl_handle, current_block_record_handle$, dxfhandle$, current_insert_handle$
+    Public layer_tbl_handle
     ''' <summary>
     ''' Fixed handles 13, 14 and 15 are used for ByBlock, ByLayer and Continuous. Like the other *14
     ''' routines, this omits the 330 owner pointers.

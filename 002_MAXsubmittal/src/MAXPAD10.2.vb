@@ -5,7 +5,8 @@ Partial Public Class MAXPAD10
     Public Function mxInsertBlock(ByVal BlkName As String, ByVal BlkView As Object, ByVal INSP As Object, ByVal CNPT As Object, ByVal MIRR As Object, ByVal ROTA As Object, ByVal SCLE As Object, Optional ByRef HID As Boolean = False)
         On Error Resume Next
         On Error GoTo PROC_ERR
-        Dim BlkID%, BLI, ENT%, CP1 As MX3DPOINT, CP2 As MX2DVECTOR, CX As Object
+        Dim BlkID%, BLI, ENT%
+        Dim CP1 As MX3DPOINT, CP2 As MX2DVECTOR, CX As Object
         Dim MXMTRX As MX3DMATRIX, ORGCD As MX3DPOINT
 
         '/// Check for Linked XREF Block...

@@ -164,22 +164,22 @@ Partial Public Class MAXPAD10
                 Select Case mxrecset(i).code0
                     Case "L"
 
-                        gr.DrawLine(Pen1, mxrecset(i).code10x, mxrecset(i).code10y, mxrecset(i).code11x, mxrecset(i).code11y)
+                        gr.DrawLine(Pen1, CSng(mxrecset(i).code10x), CSng(mxrecset(i).code10y), CSng(mxrecset(i).code11x), CSng(mxrecset(i).code11y))
                     Case "A"
 
                         ' code50 and code51 are converted from radians to degrees. The start angle
                         ' is negated and the sweep is the negated difference. With PI as π, code50
                         ' = 0 and code51 = π/2 give a start of 0 and a sweep of -90 degrees.
-                        gr.DrawArc(Pen1, mxrecset(i).code10x - Anw, mxrecset(i).code10y - Anw, 2 * Anw, 2 * Anw, -180 / PI * MajorAxis, 180 / PI * MajorAxis2)
+                        gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - Anw), CSng(mxrecset(i).code10y - Anw), CSng(2 * Anw), CSng(2 * Anw), CSng(-180 / PI * MajorAxis), CSng(180 / PI * MajorAxis2))
                     Case "C"
 
                         ' The bounding square is centred on code10 with side 2 × code40, and the
                         ' 360-degree sweep gives a full circle.
-                        gr.DrawArc(Pen1, mxrecset(i).code10x - mxrecset(i).code40, mxrecset(i).code10y - mxrecset(i).code40, 2 * mxrecset(i).code40, 2 * mxrecset(i).code40, 0, 360)
+                        gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - mxrecset(i).code40), CSng(mxrecset(i).code10y - mxrecset(i).code40), CSng(2 * mxrecset(i).code40), CSng(2 * mxrecset(i).code40), CSng(0), CSng(360))
                     Case "EX"
                         MajorAxis2 = -(mxrecset(i).code42 - mxrecset(i).code41)
 
-                        gr.DrawArc(Pen1, mxrecset(i).code10x - mxrecset(i).code41, mxrecset(i).code10y - mxrecset(i).code42, 2 * mxrecset(i).code41, 2 * mxrecset(i).code42, -180 / PI * mxrecset(i).code41, 180 / PI * MajorAxis2)
+                        gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - mxrecset(i).code41), CSng(mxrecset(i).code10y - mxrecset(i).code42), CSng(2 * mxrecset(i).code41), CSng(2 * mxrecset(i).code42), CSng(-180 / PI * mxrecset(i).code41), CSng(180 / PI * MajorAxis2))
 
                     Case "T"
                         ' code40 sets the font size in points. A new Font is built for each text
@@ -342,25 +342,25 @@ Partial Public Class MAXPAD10
 
                 Case "L"
 
-                    gr.DrawLine(Pen1, mxrecset(i).code10x, mxrecset(i).code10y, mxrecset(i).code11x, mxrecset(i).code11y)
+                    gr.DrawLine(Pen1, CSng(mxrecset(i).code10x), CSng(mxrecset(i).code10y), CSng(mxrecset(i).code11x), CSng(mxrecset(i).code11y))
 
 
                 Case "A"
 
 
-                    gr.DrawArc(Pen1, mxrecset(i).code10x - Anw, mxrecset(i).code10y - Anw, 2 * Anw, 2 * Anw, -180 / PI * MajorAxis, 180 / PI * MajorAxis2)
+                    gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - Anw), CSng(mxrecset(i).code10y - Anw), CSng(2 * Anw), CSng(2 * Anw), CSng(-180 / PI * MajorAxis), CSng(180 / PI * MajorAxis2))
 
 
                 Case "C"
 
 
-                    gr.DrawArc(Pen1, mxrecset(i).code10x - mxrecset(i).code40, mxrecset(i).code10y - mxrecset(i).code40, 2 * mxrecset(i).code40, 2 * mxrecset(i).code40, 0, 360)
+                    gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - mxrecset(i).code40), CSng(mxrecset(i).code10y - mxrecset(i).code40), CSng(2 * mxrecset(i).code40), CSng(2 * mxrecset(i).code40), CSng(0), CSng(360))
 
 
                 Case "EX"
                     MajorAxis2 = -(mxrecset(i).code42 - mxrecset(i).code41)
 
-                    gr.DrawArc(Pen1, mxrecset(i).code10x - mxrecset(i).code41, mxrecset(i).code10y - mxrecset(i).code42, 2 * mxrecset(i).code41, 2 * mxrecset(i).code42, -180 / PI * mxrecset(i).code41, 180 / PI * MajorAxis2)
+                    gr.DrawArc(Pen1, CSng(mxrecset(i).code10x - mxrecset(i).code41), CSng(mxrecset(i).code10y - mxrecset(i).code42), CSng(2 * mxrecset(i).code41), CSng(2 * mxrecset(i).code42), CSng(-180 / PI * mxrecset(i).code41), CSng(180 / PI * MajorAxis2))
                 Case "T"
                     CustomFont = New Font("Arial", mxrecset(i).code40, FontStyle.Regular, GraphicsUnit.Point, 0)
                     Dim style1 As StringFormat = New StringFormat

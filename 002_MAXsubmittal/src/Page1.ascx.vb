@@ -704,16 +704,16 @@ Public Class Page1
 
         'Get graphics type
         Select Case intGraphicsType
-            Case Globals.GraphicsOutputType.MetaFile
+            Case Globals.GraphicsOutputType.ImageEMF
                 ' Image names follow SubmittalPreview_{ProjectID}_ plus the extension, so
                 ' ProjectID 1234 with GIF gives SubmittalPreview_1234_.gif. No link script is
                 ' attached if intGraphicsType matches none of these cases.
                 tmpHyperLink1.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalPreview_" & objPBSystem.ProjectID & "_" & ".emf'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
 
-            Case Globals.GraphicsOutputType.GIF
+            Case Globals.GraphicsOutputType.ImageGIF
                 tmpHyperLink1.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalPreview_" & objPBSystem.ProjectID & "_" & ".gif'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
 
-            Case Globals.GraphicsOutputType.PNG
+            Case Globals.GraphicsOutputType.ImagePNG
                 tmpHyperLink1.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalPreview_" & objPBSystem.ProjectID & "_" & ".png'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
 
             Case Globals.GraphicsOutputType.PDF
@@ -777,17 +777,17 @@ Public Class Page1
 
         'Get graphics type
         Select Case intGraphicsType
-            Case Globals.GraphicsOutputType.MetaFile
+            Case Globals.GraphicsOutputType.ImageEMF
                 tmpHyperLink2.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalSuctionHeader_" & objPBSystem.ProjectID & "_" & ".emf'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink3.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalDischargeHeader_" & objPBSystem.ProjectID & "_" & ".emf'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink4.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalBaseAssembly_" & objPBSystem.ProjectID & "_" & ".emf'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
 
-            Case Globals.GraphicsOutputType.GIF
+            Case Globals.GraphicsOutputType.ImageGIF
                 tmpHyperLink2.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalSuctionHeader_" & objPBSystem.ProjectID & "_" & ".gif'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink3.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalDischargeHeader_" & objPBSystem.ProjectID & "_" & ".gif'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink4.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalBaseAssembly_" & objPBSystem.ProjectID & "_" & ".gif'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
 
-            Case Globals.GraphicsOutputType.PNG
+            Case Globals.GraphicsOutputType.ImagePNG
                 tmpHyperLink2.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalSuctionHeader_" & objPBSystem.ProjectID & "_" & ".png'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink3.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalDischargeHeader_" & objPBSystem.ProjectID & "_" & ".png'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")
                 tmpHyperLink4.Attributes.Add("onclick", "openWindow('" & strHostDirectory & "/Pages/ImageViewerSM.aspx?ImageName=" & "SubmittalBaseAssembly_" & objPBSystem.ProjectID & "_" & ".png'," & trueWindow.Width & "," & trueWindow.Height & ",'Preview')")

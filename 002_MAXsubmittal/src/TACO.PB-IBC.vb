@@ -1,4 +1,3 @@
-Imports Interop.MXingtopdf.MXingToPDF10
 
 Partial Public Class BRAMELIX
 

@@ -28,7 +28,7 @@ Module modMain
 #Region "Variables"
 
     Public LocalUserInfo As UserInformation
-    Public JECADDWebService As New WS_SELNENO.UpdateService
+    Public BRIVEMEXWebService As New WS_SELNENO.UpdateService
     Public WS_LOCAL As New LOCALHOST.UpdateService
 
     Public SelneNoInfo As String = "100 Sample Road" + vbLf + "Springfield NY 00000-0000" + vbLf + "Phone: 555-0100" + vbLf + "Fax: 555-0101" + vbLf + "Toll Free: 1.800.555.0199"

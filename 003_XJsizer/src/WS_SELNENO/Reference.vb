@@ -786,4 +786,309 @@ Namespace WS_SELNENO
         End Function
     End Class
     
+    Public Delegate Sub GetDateNowCompletedEventHandler(ByVal sender As Object, ByVal e As GetDateNowCompletedEventArgs)
+
+    Partial Public Class GetDateNowCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub VerifyUserCompletedEventHandler(ByVal sender As Object, ByVal e As VerifyUserCompletedEventArgs)
+
+    Partial Public Class VerifyUserCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub RegisterUserCompletedEventHandler(ByVal sender As Object, ByVal e As RegisterUserCompletedEventArgs)
+
+    Partial Public Class RegisterUserCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub SaveXMLDataSetCompletedEventHandler(ByVal sender As Object, ByVal e As SaveXMLDataSetCompletedEventArgs)
+
+    Partial Public Class SaveXMLDataSetCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub SaveXMLDataTableCompletedEventHandler(ByVal sender As Object, ByVal e As SaveXMLDataTableCompletedEventArgs)
+
+    Partial Public Class SaveXMLDataTableCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub GetXMLDataTableCompletedEventHandler(ByVal sender As Object, ByVal e As GetXMLDataTableCompletedEventArgs)
+
+    Partial Public Class GetXMLDataTableCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub GetXMLDataSetCompletedEventHandler(ByVal sender As Object, ByVal e As GetXMLDataSetCompletedEventArgs)
+
+    Partial Public Class GetXMLDataSetCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As System.Data.DataSet
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), System.Data.DataSet)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub GetRootFolderCompletedEventHandler(ByVal sender As Object, ByVal e As GetRootFolderCompletedEventArgs)
+
+    Partial Public Class GetRootFolderCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub CheckForNewUpdatesCompletedEventHandler(ByVal sender As Object, ByVal e As CheckForNewUpdatesCompletedEventArgs)
+
+    Partial Public Class CheckForNewUpdatesCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Object
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Object)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub GetNamesXMLUpdateHeadersCompletedEventHandler(ByVal sender As Object, ByVal e As GetNamesXMLUpdateHeadersCompletedEventArgs)
+
+    Partial Public Class GetNamesXMLUpdateHeadersCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub CheckConnectionToServerCompletedEventHandler(ByVal sender As Object, ByVal e As CheckConnectionToServerCompletedEventArgs)
+
+    Partial Public Class CheckConnectionToServerCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Short
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Short)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub UploadFileCompletedEventHandler(ByVal sender As Object, ByVal e As UploadFileCompletedEventArgs)
+
+    Partial Public Class UploadFileCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As String
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), String)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub DownloadFileCompletedEventHandler(ByVal sender As Object, ByVal e As DownloadFileCompletedEventArgs)
+
+    Partial Public Class DownloadFileCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Object
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Object)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub CheckIfFileExistsCompletedEventHandler(ByVal sender As Object, ByVal e As CheckIfFileExistsCompletedEventArgs)
+
+    Partial Public Class CheckIfFileExistsCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Object
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Object)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub DownloadBytesCompletedEventHandler(ByVal sender As Object, ByVal e As DownloadBytesCompletedEventArgs)
+
+    Partial Public Class DownloadBytesCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Object
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Object)
+            End Get
+        End Property
+    End Class
+    Public Delegate Sub GetFileBytesCompletedEventHandler(ByVal sender As Object, ByVal e As GetFileBytesCompletedEventArgs)
+
+    Partial Public Class GetFileBytesCompletedEventArgs
+        Inherits System.ComponentModel.AsyncCompletedEventArgs
+
+        Private results() As Object
+
+        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
+            MyBase.New(exception, cancelled, userState)
+            Me.results = results
+        End Sub
+
+        Public ReadOnly Property Result() As Object
+            Get
+                Me.RaiseExceptionIfNecessary()
+                Return CType(Me.results(0), Object)
+            End Get
+        End Property
+    End Class
+
 End Namespace
