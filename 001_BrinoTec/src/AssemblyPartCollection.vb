@@ -79,7 +79,7 @@ Public Class AssemblyPartCollection
         Return mCol
     End Function
 
-    Public Function AddBOMPart(ByVal mPartNumberID As String, ByVal mPartQty As Single, ByVal ConfigurationString As String, ByVal AdditionalDesc As String)
+    Public Function AddBOMPart(ByVal mPartNumberID As String, Optional ByVal mPartQty As Single = 1, Optional ByVal ConfigurationString As String = "", Optional ByVal AdditionalDesc As String = "")
         Dim mUtility As New Utilities
 
         Dim mDataTable As DataTable

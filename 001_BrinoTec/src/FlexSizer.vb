@@ -165,6 +165,7 @@ Public Class FlexSizer
         Frm.txtUserCompanyName.Text = ATTR.UserInfo.CompanyName
         Frm.txtTypeBusiness.Text = ATTR.UserInfo.TypeOfBusiness
         Frm.txtCity.Text = ATTR.UserInfo.City
+        Frm.txtZIP.Text = ATTR.UserInfo.Zip
         Frm.txtState.Text = ATTR.UserInfo.State
         Frm.txtCountry.Text = ATTR.UserInfo.Country
 

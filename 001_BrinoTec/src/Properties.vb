@@ -21,7 +21,7 @@ Public Class Properties
             Return _PropertyCollection
         End Get
     End Property
-    Default Public ReadOnly Property this(ByVal PropertyName As String)
+    Default Public ReadOnly Property Item(ByVal PropertyName As String)
         Get
             Return GetPropertyValue(PropertyName)
         End Get
