@@ -125,8 +125,7 @@ Public Class AssemblyPartCollection
 
     ''' <summary>
     ''' A rule is a list of "Block/Value" terms joined by "&amp;", and every term must match. A term
-    ''' containing "#" lists alternatives, and the first alternative that matches returns True for
-    ''' the whole rule at once.
+    ''' containing "#" lists alternatives, and it matches when one of them does.
     ''' </summary>
     Private Function ValidateRule(ByVal ConfigurationString As String, ByVal PartRule As String) As Boolean
         Dim BoolString As String = PartRule
@@ -159,12 +158,13 @@ Public Class AssemblyPartCollection
                     If BlockDetailValue <> String.Empty Then
                         Valid = CompareDetails(BlockDetailValue, BlockValue)
                         If Valid = True Then
-                            Return True
+                            Exit For
                         End If
                     End If
 
                 Next
-
+                If Valid = False Then Return False
+                Continue For
             End If
             BlockName = RulesArray(RulesArrayIndex).Substring(0, RulesArray(RulesArrayIndex).IndexOf("/"))
             BlockValue = RulesArray(RulesArrayIndex).Substring(RulesArray(RulesArrayIndex).IndexOf("/") + 1)
@@ -196,7 +196,7 @@ Public Class AssemblyPartCollection
 
         BlockIndex = ConfigurationString.IndexOf(BlockName & "/")
 
-        If BlockIndex > 0 Then
+        If BlockIndex >= 0 Then
             SemiIndex = ConfigurationString.IndexOf("&", BlockIndex)
             If SemiIndex = -1 Then
                 BlockPart = ConfigurationString.Substring(BlockIndex)

@@ -7,9 +7,8 @@ Partial Public Class BGPB
 
         Dim mImageFolder As String = System.AppDomain.CurrentDomain.BaseDirectory & "\img"
 
-        ' Substring(0, 2) throws if PumpSeries is shorter than two characters, so the lead pump
-        ' must carry a series code of at least that length.
-        Dim PumpSeries As String = pbInfo.PumpLead.PumpSeries.Substring(0, 2)
+        ' The first four characters of the series ("1531") pick the fitting sizes.
+        Dim PumpSeries As String = Strings.Left(pbInfo.PumpLead.PumpSeries, 4)
 
         Dim DischPipeDia As Single = GetPipeDiameter(pbInfo.DischargeHeaderSize, mPipeMaterial.Coper)
 

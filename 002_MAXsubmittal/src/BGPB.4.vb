@@ -202,7 +202,7 @@ Partial Public Class BGPB
         If pbInfo.PumpLead.PumpSeries <> "" Then
 
             strSQL = "SELECT * FROM tblPumpData " _
-                    & "WHERE PumpSeries='" & pbInfo.PumpLead.PumpSeries.Substring(0, 5).Replace("'", "''") & "'"
+                    & "WHERE PumpSeries='" & Strings.Left(pbInfo.PumpLead.PumpSeries, 5).Replace("'", "''") & "'"
             ds = u.GetDataSet(strSQL)
             dt = ds.Tables(0)
             rowCount = dt.Rows.Count
@@ -221,7 +221,7 @@ Partial Public Class BGPB
         If pbInfo.PumpLag.PumpSeries <> "" Then
 
             strSQL = "SELECT * FROM tblPumpData " _
-                    & "WHERE PumpSeries='" & pbInfo.PumpLag.PumpSeries.Substring(0, 5).Replace("'", "''") & "'"
+                    & "WHERE PumpSeries='" & Strings.Left(pbInfo.PumpLag.PumpSeries, 5).Replace("'", "''") & "'"
             ds = u.GetDataSet(strSQL)
             dt = ds.Tables(0)
             rowCount = dt.Rows.Count

@@ -106,6 +106,7 @@ Partial Public Class BGPB
                     Case mPumpConfiguration.Horizontal
                         ' The relief valve parts are kept in SubBOM_ReliefVLV and also appended
                         ' under the parent BOM.
+                        BOMPartCollection.ParentBOM = New AssemblyPartCollection
                         BOMPartCollection.SubBOM_ReliefVLV = InsertBOMParts(MXPAD, ACCESS_COL.Relief_VLV)
                         BOMPartCollection.ParentBOM.AppendChildPartCollection(BOMPartCollection.SubBOM_ReliefVLV)
                         BOMPartCollection.ParentBOM.AppendChildPartCollection(InsertBOMParts(MXPAD, ACCESS_COL.SS_FLG_V))
@@ -130,9 +131,8 @@ Partial Public Class BGPB
     ''' connection, dimensions and a title block.
     ''' </summary>
     Sub GenerateSuctionHeaderDrawing(ByRef MXPAD As MAXPAD10, ByVal OutputType As Globals.GraphicsOutputType, ByVal GenerateThumbnailImage As Boolean)
-        ' Substring throws when PumpSeries is shorter than two characters, so the lead pump must
-        ' carry a series of at least that length.
-        Dim pumpSeries As String = pbInfo.PumpLead.PumpSeries.Substring(0, 2)
+        ' The first four characters of the series ("1531") pick the branch piping.
+        Dim pumpSeries As String = Strings.Left(pbInfo.PumpLead.PumpSeries, 4)
         Dim headerPipeDia As Single
         ' The header diameter offsets dimensions and leaders from the pipe centre line to its
         ' surface.

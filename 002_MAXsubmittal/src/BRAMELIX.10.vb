@@ -304,10 +304,6 @@ Partial Public Class BRAMELIX
             ptBubble2 = BOMItemCollection(j).BalloonPoint2
             bubbleTXT = BOMItemCollection(j).BalloonItem
             itemTXT = BOMItemCollection(j).BalloonDesc
-            ' Lead and lag pump descriptions print as fixed series text here. GenerateDetailBOM
-            ' prints the stored description.
-            If itemTXT.StartsWith("Lag Pump,", StringComparison.Ordinal) Then itemTXT = "Lag Pump, Series 1531-2G"
-            If itemTXT.StartsWith("Lead Pump,", StringComparison.Ordinal) Then itemTXT = "Lead Pump, Series 1531-2G"
             qtyTXT = BOMItemCollection(j).BalloonQty
             'text entities
             MXPAD.mxNewEntityBALLOON(bubbleTXT, MXDIM.DIMLAY, MXDIM.DIMSCALE, ptBubble1.X, ptBubble1.Y, ptBubble2.X, ptBubble2.Y)

@@ -23,7 +23,7 @@ Partial Public Class BRAMELIX
     ''' images and DXF. Pump types other than CI and KV get no pump assembly.
     ''' </summary>
     Public Sub GeneratePressureBoosterSubmittal(ByRef MXPAD As MAXPAD10, ByVal OutputType As GraphicsOutputType, ByVal GenerateThumbnailImage As Boolean)
-        Dim imageDirectory As String = AppDomain.CurrentDomain.BaseDirectory & "\img"
+        Dim imageDirectory As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img")
 
         ' The pad is passed ByRef and reused, so it is reset before any of the settings and
         ' drawing below are applied.
@@ -302,9 +302,8 @@ Partial Public Class BRAMELIX
         MXPAD.mxRegen()
         MXPAD.mxRedrawGraphics(OutputType, GenerateThumbnailImage)
 
-        ' The DXF name is fixed, so each run overwrites the previous SubmittalDXF.dxf in the img
-        ' folder.
-        MXPAD.DXFout(imageDirectory & "\SubmittalDXF.dxf")
+        ' The DXF goes to the img folder, named by ProjectID like the preview image.
+        MXPAD.DXFout(IO.Path.Combine(imageDirectory, "SubmittalDXF_" & ProjectID & "_.dxf"))
 
     End Sub
 

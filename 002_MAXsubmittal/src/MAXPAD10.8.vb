@@ -359,7 +359,7 @@ Partial Public Class MAXPAD10
         On Error Resume Next
         ' The table is read only while Layers has an upper bound of 0.
         If UBound(Layers) = 0 Then
-            mxReadLayers("tblLAYERS")
+            mxReadLayers("LAYERS")
         End If
 
         Dim lcounter As Integer

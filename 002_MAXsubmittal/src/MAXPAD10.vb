@@ -12,7 +12,7 @@ Partial Public Class MAXPAD10
     Public mxExportThumImageWidth As Integer
     Public mxExportThumImageHeight As Integer
 
-    Private BlkDB() As MxBlock
+    Private BlkDB(0) As MxBlock
     Private EntityCollectionGR As GraphicsEntities
     Private EntityCollection() As MXEntityRecord
     Private Layers() As MXLayer
@@ -379,8 +379,8 @@ Partial Public Class MAXPAD10
     End Function
 
     ''' <summary>
-    ''' This grows BlkDB by one slot and returns the new top index. If BlkDB was never dimensioned,
-    ''' UBound raises, the handler is reached, and 0 is returned without any resize.
+    ''' This grows BlkDB by one slot and returns the new top index. BlkDB starts with slot 0, so
+    ''' the first block lands at index 1.
     ''' </summary>
     Private Function mxSetNewBlock() As Integer
         On Error GoTo err

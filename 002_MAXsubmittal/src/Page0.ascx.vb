@@ -90,7 +90,7 @@ Public Class Page0
     Property ProjectID() As String
         Get
             If ViewState("ProjectID") Is Nothing Then
-                Return "0" 'we use ProjectID 0 for demo from the Web
+                Return ""
             Else
                 Return CType(ViewState("ProjectID"), String)
             End If
@@ -679,10 +679,11 @@ Public Class Page0
 
         sExe = System.AppDomain.CurrentDomain.BaseDirectory
         Dim strHostName As String
-        ' InStr returns a position, so any match counts as true, and the match ignores case. Any
-        ' other base directory links to the public host.
-        If InStr(sExe, "C:/inetpub/wwwroot", CompareMethod.Text) Then
-            strHostName = "http://localhost/MAXsubmittal"
+        ' InStr returns a position, so any match counts as true, and the match ignores case. A site
+        ' under wwwroot (the local one, as in ConnectionStringSQL) links to itself; any other base
+        ' directory links to the public host.
+        If InStr(sExe, "wwwroot", CompareMethod.Text) Then
+            strHostName = Request.Url.GetLeftPart(UriPartial.Authority) & Request.ApplicationPath
         Else
             strHostName = "http://www.pumpshop.example:8085"
         End If
@@ -845,9 +846,9 @@ Public Class Page0
                 ' With an equal split, each pump is shown carrying an equal share of the system
                 ' flow. For example, 200 GPM across 3 pumps is 66.67, and CType rounds that to 67.
                 iFlow = CType(mPBinfo.SystemRatedFlow / mPBinfo.PackageType, Integer)
-                strLine = "1531-2G, " & iFlow & " GPM, " & mPumpData.PumpMotorHP & " HP, " & mPumpData.PumpMotorRPM & " RPM"
+                strLine = mPumpData.PumpSeries & ", " & iFlow & " GPM, " & mPumpData.PumpMotorHP & " HP, " & mPumpData.PumpMotorRPM & " RPM"
             Else
-                strLine = "1531-2G, " & mPumpData.PumpFlow & " GPM, " & mPumpData.PumpMotorHP & " HP, " & mPumpData.PumpMotorRPM & " RPM"
+                strLine = mPumpData.PumpSeries & ", " & mPumpData.PumpFlow & " GPM, " & mPumpData.PumpMotorHP & " HP, " & mPumpData.PumpMotorRPM & " RPM"
             End If
         End If
 

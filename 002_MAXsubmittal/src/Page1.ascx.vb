@@ -602,10 +602,9 @@ Public Class Page1
         'Insert database information into object
         'Check package selection
         If Not lspPumpModel.SelectedValue = "" Then
-            ' The pump type is the text before the first space of the selected value, so "KV 123"
-            ' gives "KV". A value with no space makes IndexOf return -1, and Mid then throws on
-            ' the negative length.
-            objPBSystem.pbInfo.PumpLead.PumpType = Mid(lspPumpModel.SelectedValue, 1, lspPumpModel.SelectedValue.IndexOf(" "))
+            ' The list's "1531 - ..." item is pump type CI and its "80 - ..." item KV, the codes
+            ' Set_cmbPumpModel and the data sheet use.
+            objPBSystem.pbInfo.PumpLead.PumpType = If(lspPumpModel.SelectedValue.StartsWith("1531 "), "CI", "KV")
             objPBSystem.pbInfo.PumpLag.PumpType = objPBSystem.pbInfo.PumpLead.PumpType
             ' Saved so that later requests start from the parsed type.
             cbm_PumpModelValue = objPBSystem.pbInfo.PumpLead.PumpType
@@ -690,9 +689,10 @@ Public Class Page1
 
         ' InStr returns a position, and any nonzero position counts as True. The test is
         ' case-insensitive because of CompareMethod.Text. It decides the host base that every
-        ' preview link below starts with.
-        If InStr(Filelocation, "C:/inetpub/wwwroot", CompareMethod.Text) Then
-            strHostDirectory = "http://localhost/MAXsubmittal"
+        ' preview link below starts with: a site under wwwroot (the local one, as in
+        ' ConnectionStringSQL) links to itself.
+        If InStr(Filelocation, "wwwroot", CompareMethod.Text) Then
+            strHostDirectory = Request.Url.GetLeftPart(UriPartial.Authority) & Request.ApplicationPath
         Else
             strHostDirectory = "http://www.brivemex.com"
         End If
