@@ -1,5 +1,4 @@
 ' Helpers of the tests: run a program of bin/ as a user starts it, find its windows, and work a modal form.
-
 Friend Module TestUi
     Friend ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
 
@@ -28,20 +27,39 @@ Friend Module TestUi
         End Using
     End Function
 
-    ' Runs work on the first open form of type T once it shows (e.g. inside a ShowDialog the test started).
-    Friend Sub OnForm(Of T As Form)(work As Action(Of T))
+    Private Failure As Exception
+
+    ' Runs work on the first open form of type T (that fits) once it shows, e.g. inside a ShowDialog that the
+    ' test starts through Handle. Should work fail, the form is closed and Handle throws its exception.
+    Friend Sub OnForm(Of T As Form)(work As Action(Of T), Optional fits As Func(Of T, Boolean) = Nothing)
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (fits Is Nothing OrElse fits(x)))
+                                   If f Is Nothing Then Return
                                    timer.Stop()
-                                   work(f)
+                                   Try
+                                       work(f)
+                                   Catch ex As Exception
+                                       Failure = ex
+                                       f.Close()
+                                   End Try
                                End Sub
         timer.Start()
     End Sub
 
+    ' Answers the next file dialog (Mono's own dialog form) with path.
+    Friend Sub OnFileDialog(path As String)
+        OnForm(Of Form)(Sub(f)
+                            f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                            f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                        End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Sub
+
     ' Calls a form's private event handler as the control's event would.
     Friend Function Handle(target As Object, handler As String, Optional e As EventArgs = Nothing) As Object
-        Return target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {target, e})
+        Failure = Nothing
+        Dim result As Object = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {target, e})
+        If Failure IsNot Nothing Then Throw Failure
+        Return result
     End Function
 End Module

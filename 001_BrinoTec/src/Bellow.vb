@@ -1292,7 +1292,7 @@ Public Class Bellow
                                     ' * Bellow Collar Length1
                                     _BellowCollarLength1 = _GapBandMin
                                     ' * Bellow Collar Length2
-                                    _BellowCollarLength2 = _GapPipe1
+                                    _BellowCollarLength2 = _GapPipe2
 
                                     If _Gap1 < _GapPipeMin Then
                                         If _TotalAssemblyLength < (_BFL_Cal + _GapBandMin + _GapFlangeToBandMin + _CurrentFlange2.mY + _GapPipeMin) Then
@@ -1922,6 +1922,7 @@ Public Class Bellow
         DrawBellow(GR, 0, 0)
         MXDXF.DXFEnd()
         MXDXF.SaveDXF(mDXFfile)
+        MXDXF = Nothing
     End Sub
 
     ''' <summary>

@@ -434,9 +434,8 @@ Proceed:
         Dim mUtilities As New Utilities
 
         Dim ascicenc As Encoding = Encoding.Default
-        ' The path is relative to the current working directory. Without the file the array keeps
-        ' its previous contents.
-        Dim fileinfo As New System.IO.FileInfo("Data\XJ_Images_MainPreview.xml")
+        ' Without the file the array keeps its previous contents.
+        Dim fileinfo As New System.IO.FileInfo(AppDomain.CurrentDomain.BaseDirectory & "Data\XJ_Images_MainPreview.xml")
 
         If (fileinfo.Exists) Then
             'XJ_Images_MainPreview.xml
@@ -480,7 +479,7 @@ Proceed:
         Dim mUtilities As New Utilities
 
         Dim ascicenc As Encoding = Encoding.Default
-        Dim fileinfo As New System.IO.FileInfo("Data\XJ_Images_Misc.xml")
+        Dim fileinfo As New System.IO.FileInfo(AppDomain.CurrentDomain.BaseDirectory & "Data\XJ_Images_Misc.xml")
 
         If (fileinfo.Exists) Then
             'XJ_Images_Misc.xml

@@ -426,10 +426,8 @@ Partial Public Class frmBellow
 
             'Preview
             If PrintPreview.ShowDialog() = DialogResult.OK Then
-                ' The preview renders with the caller's CurrentDocumentType, but the real print is
-                ' forced to ShopOrder. An EJMA preview therefore prints as a shop order or
-                ' submittal.
-                CurrentDocumentType = Globals.DocumentType.ShopOrder
+                ' Mono's preview leaves its own print controller on the document.
+                docToPrint.PrintController = New Printing.StandardPrintController()
                 docToPrint.Print()
             End If
 
@@ -517,10 +515,11 @@ Partial Public Class frmBellow
             End If
 
 
-            ' BellowMaterial is used as the radio button name as it stands, e.g. "optBelOTHER".
-            oUtilities.SetGroupBoxCheckedItem(_CurrentBellow.BellowMaterial, GroupBox5)
-            If _CurrentBellow.BellowMaterial = "optBelOTHER" Then
-                txtBelOTHER.Text = _CurrentBellow.BellowMaterialDesc
+            ' MaterialType is the fitting alloy's radio button name as it stands, e.g. "optMat316SS";
+            ' a new design keeps the designer's default.
+            If _CurrentBellow.MaterialType <> "" Then oUtilities.SetGroupBoxCheckedItem(_CurrentBellow.MaterialType, GroupBox4)
+            If _CurrentBellow.MaterialType = "optMatOTHER" Then
+                txtMatOTHER.Text = _CurrentBellow.MaterialTypeDesc
             End If
 
 
