@@ -65,4 +65,39 @@ Public Class SqlServerTests
         Dim failure As SqlException = Assert.Throws(Of SqlException)(Sub() Execute("REPsubmittal", "SELECT * FROM tblMissing"))
         Assert.Contains("tblMissing", failure.Message)
     End Sub
+
+    ' B11-B13, Network mode: BrinoTec's data layer, pointed at the stand-in by the setting of its .config, saves a customer,
+    ' a quote and its item into the catalog made from Data/FLEXmaster.sql, updates the quote and lists both back.
+    <Fact>
+    Public Sub BrinoTecNetworkModeSavesAndListsQuotesInTheStandIn()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "FLEXmaster.sql"), Path.Combine(Folder, "FLEXmaster.sql"))
+        Dim config As String = Path.Combine(Folder, "BrinoTec.exe.config")
+        File.WriteAllText(config, "<configuration><appSettings><add key=""ConnectionStringSQL"" value=""" & Connect("FLEXmaster") & """/></appSettings></configuration>")
+        Dim domain As AppDomain = AppDomain.CreateDomain("BrinoTec", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
+        Try
+            Dim program As NetworkMode = CType(domain.CreateInstanceAndUnwrap(GetType(NetworkMode).Assembly.FullName, GetType(NetworkMode).FullName), NetworkMode)
+            Assert.Equal({"1", "QFLH000001", "Acme", "Air", "1250.5", Date.Today.AddDays(14).ToShortDateString(), "1", "1", "Size=4|Plies=2", "625.25"}, program.SaveAndList())
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    ' BrinoTec's own calls, in an application domain whose .config holds the setting.
+    Public Class NetworkMode
+        Inherits MarshalByRefObject
+
+        Public Function SaveAndList() As String()
+            BrinoTec.modMain.DBConnectionMode = 2
+            Dim data As New BrinoTec.DataAccessLayer.SQLDataAccessLayer(BrinoTec.DataAccessLayer.SQLDataAccessLayer.ConnectionMode.Network)
+            Dim customerID As Integer = data.CreateNewCustomer(New BrinoTec.BusinessLogicLayer.Customer(0, "Acme", "Ann", "USA", "1 Main St", "Springfield", "IL", "62701", "555-0100", ""))
+            Dim shipped As Date = Date.Today.AddDays(14)
+            Dim quoteID As Integer = data.CreateNewQuote(New BrinoTec.BusinessLogicLayer.Quote(0, customerID, 0, Date.Now, shipped, 3, "Truck", 1250.5F, "Tag-1", 0))
+            data.CreateNewQuoteItem(New BrinoTec.BusinessLogicLayer.QuoteItem(0, quoteID, 0, "Bellows 4 in", "Size=4|Plies=2", 2, 625.25F, 40.5F))
+            data.UpdateQuote(New BrinoTec.BusinessLogicLayer.Quote(quoteID, customerID, 0, Date.Now, shipped, 3, "Air", 1250.5F, "Tag-1", 1))
+            Dim quote As BrinoTec.BusinessLogicLayer.Quote = data.GetQuotes("")(0)
+            Dim item As BrinoTec.BusinessLogicLayer.QuoteItem = data.GetQuoteItems(" WHERE (QuoteID=" & quoteID & ")")(0)
+            Return {CStr(quote.QuoteID), quote.QuoteNumber, quote.CustomerName, quote.ShipVIA, CStr(quote.TotalPrice), quote.DateShipped.ToShortDateString(),
+                    CStr(quote.Revision), CStr(item.Item), item.ProductProperties, CStr(item.Price)}
+        End Function
+    End Class
 End Class

@@ -20,8 +20,8 @@ Public Class Utilities
             Dim strBaseDir As String = System.AppDomain.CurrentDomain.BaseDirectory
 
 
-            ' defining database type and path 
-            Dim ConnStringSQL As String = "Data Source=tcp:mssql07.discountasp.net,1433;User Id=<db-user>;Password=<db-password>;Initial Catalog=<database>"
+            ' defining database type and path (the setting ConnectionStringSQL of the exe's .config, when there, wins)
+            Dim ConnStringSQL As String = If(System.Configuration.ConfigurationSettings.AppSettings("ConnectionStringSQL"), "Data Source=tcp:mssql07.discountasp.net,1433;User Id=<db-user>;Password=<db-password>;Initial Catalog=<database>")
             If ConnStringSQL Is Nothing OrElse Not (ConnStringSQL.Length > 0) Then
                 Throw New System.ApplicationException("ConnectionString configuration.")
 
