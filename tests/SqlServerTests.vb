@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 
 ' The SQL Server stand-in (stubs/SqlServer), started for each test on a free loopback port over a temporary folder.
 Public Class SqlServerTests

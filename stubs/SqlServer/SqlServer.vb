@@ -2,12 +2,6 @@
 ' (no encryption, any user). Catalog <name> is the SQLite file <name>.db in the folder given (made from <name>.sql there
 ' when it is missing); each batch and each sp_executesql call runs on it through Mono.Data.Sqlite.
 ' mono SqlServer.exe [port, default 1433, 0 for any free one] [folder, default .] prints the port it listens on.
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Module SqlServer
     Private Folder As String = "."
