@@ -236,6 +236,8 @@ Public Class Utilities
 
         End Try
         Try
+            Dim converter As New MXingtopdf.MXpdfutil
+            converter.ConvertImgToPDF(ImgFile, PDFfile)
         Catch ex As Exception
 
         End Try
