@@ -1,0 +1,102 @@
+
+' The SQL Server stand-in (stubs/SqlServer), started for each test on a free loopback port over a temporary folder.
+Public Class SqlServerTests
+    Implements IDisposable
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly Server As Process
+    Private ReadOnly Port As String
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SqlServer.exe") & """ 0 """ & Folder & """")
+        start.UseShellExecute = False
+        start.RedirectStandardOutput = True
+        Server = Process.Start(start)
+        Port = Server.StandardOutput.ReadLine()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill()
+        Server.WaitForExit()
+        Directory.Delete(Folder, True)
+    End Sub
+
+    Private Function Connect(ByVal catalog As String) As String
+        Return "Data Source=127.0.0.1," & Port & ";User Id=test;Password=test;Initial Catalog=" & catalog
+    End Function
+
+    Private Sub Execute(ByVal catalog As String, ByVal sql As String)
+        Using connection As New SqlConnection(Connect(catalog))
+            connection.Open()
+            Dim command As New SqlCommand(sql, connection)
+            command.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' The site's new project number (MAXutilities.RequestProjectID): a parameterised INSERT with GETDATE(), then
+    ' SELECT @@IDENTITY on the same connection.
+    <Fact>
+    Public Sub SelectIdentityAfterAParameterisedInsertReturnsTheNewId()
+        Execute("REPsubmittal", "CREATE TABLE tblProjectID (ID INTEGER PRIMARY KEY AUTOINCREMENT, ProjectRequestIP TEXT, TimeStamp DATETIME); INSERT INTO tblProjectID (ProjectRequestIP) VALUES ('first')")
+        Using connection As New SqlConnection(Connect("REPsubmittal"))
+            Dim insert As New SqlCommand("INSERT INTO tblProjectID (ProjectRequestIP, TimeStamp) VALUES (@UserIP, GETDATE())", connection)
+            insert.Parameters.AddWithValue("@UserIP", "10.0.0.2")
+            connection.Open()
+            Assert.Equal(1, insert.ExecuteNonQuery())
+            Assert.Equal(2, CInt(New SqlCommand("SELECT @@IDENTITY", connection).ExecuteScalar()))
+        End Using
+    End Sub
+
+    ' Column types as MAXutilities.Validate and BrinoTec's readers take them from a filled DataSet: int, real, text, NULL.
+    <Fact>
+    Public Sub ColumnsReachTheDataSetAsInt32SingleStringAndDBNull()
+        Execute("REPsubmittal", "CREATE TABLE tblPricing (IDNumber TEXT, PartID INT, Cost REAL, Description TEXT); INSERT INTO tblPricing VALUES ('BASE_MISC', 7, 12.5, NULL)")
+        Dim found As New DataSet
+        Using connection As New SqlConnection(Connect("REPsubmittal"))
+            Call New SqlDataAdapter("SELECT * FROM [dbo].[tblPricing] WHERE IDNumber='BASE_MISC'", connection).Fill(found)
+        End Using
+
+        Assert.Equal(New Object() {"BASE_MISC", 7, 12.5F, DBNull.Value}, found.Tables(0).Rows(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub AnSqlErrorReachesTheCallerAsSqlException()
+        Dim failure As SqlException = Assert.Throws(Of SqlException)(Sub() Execute("REPsubmittal", "SELECT * FROM tblMissing"))
+        Assert.Contains("tblMissing", failure.Message)
+    End Sub
+
+    ' B11-B13, Network mode: BrinoTec's data layer, pointed at the stand-in by the setting of its .config, saves a customer,
+    ' a quote and its item into the catalog made from Data/FLEXmaster.sql, updates the quote and lists both back.
+    <Fact>
+    Public Sub BrinoTecNetworkModeSavesAndListsQuotesInTheStandIn()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "FLEXmaster.sql"), Path.Combine(Folder, "FLEXmaster.sql"))
+        Dim config As String = Path.Combine(Folder, "BrinoTec.exe.config")
+        File.WriteAllText(config, "<configuration><appSettings><add key=""ConnectionStringSQL"" value=""" & Connect("FLEXmaster") & """/></appSettings></configuration>")
+        Dim domain As AppDomain = AppDomain.CreateDomain("BrinoTec", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
+        Try
+            Dim program As NetworkMode = CType(domain.CreateInstanceAndUnwrap(GetType(NetworkMode).Assembly.FullName, GetType(NetworkMode).FullName), NetworkMode)
+            Assert.Equal({"1", "QFLH000001", "Acme", "Air", "1250.5", Date.Today.AddDays(14).ToShortDateString(), "1", "1", "Size=4|Plies=2", "625.25"}, program.SaveAndList())
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    ' BrinoTec's own calls, in an application domain whose .config holds the setting.
+    Public Class NetworkMode
+        Inherits MarshalByRefObject
+
+        Public Function SaveAndList() As String()
+            BrinoTec.modMain.DBConnectionMode = 2
+            Dim data As New BrinoTec.DataAccessLayer.SQLDataAccessLayer(BrinoTec.DataAccessLayer.SQLDataAccessLayer.ConnectionMode.Network)
+            Dim customerID As Integer = data.CreateNewCustomer(New BrinoTec.BusinessLogicLayer.Customer(0, "Acme", "Ann", "USA", "1 Main St", "Springfield", "IL", "62701", "555-0100", ""))
+            Dim shipped As Date = Date.Today.AddDays(14)
+            Dim quoteID As Integer = data.CreateNewQuote(New BrinoTec.BusinessLogicLayer.Quote(0, customerID, 0, Date.Now, shipped, 3, "Truck", 1250.5F, "Tag-1", 0))
+            data.CreateNewQuoteItem(New BrinoTec.BusinessLogicLayer.QuoteItem(0, quoteID, 0, "Bellows 4 in", "Size=4|Plies=2", 2, 625.25F, 40.5F))
+            data.UpdateQuote(New BrinoTec.BusinessLogicLayer.Quote(quoteID, customerID, 0, Date.Now, shipped, 3, "Air", 1250.5F, "Tag-1", 1))
+            Dim quote As BrinoTec.BusinessLogicLayer.Quote = data.GetQuotes("")(0)
+            Dim item As BrinoTec.BusinessLogicLayer.QuoteItem = data.GetQuoteItems(" WHERE (QuoteID=" & quoteID & ")")(0)
+            Return {CStr(quote.QuoteID), quote.QuoteNumber, quote.CustomerName, quote.ShipVIA, CStr(quote.TotalPrice), quote.DateShipped.ToShortDateString(),
+                    CStr(quote.Revision), CStr(item.Item), item.ProductProperties, CStr(item.Price)}
+        End Function
+    End Class
+End Class
