@@ -713,7 +713,7 @@ Public Class Page0
                     "<div class='JRsmN'><font color='#ff0066'>" & _
                     "Note: Before viewing the submittal drawing please close any previously opened submittal preview windows." & _
                     "</font></div>"
-        lblNotAvailable = Me.ParseControl(strMarkup)
+        lblNotAvailable = New LiteralControl(strMarkup)
 
         'The following code creates the links only when SubmittalDrawingGenerated is true
         If ValidSelection = True And SubmittalDrawingGenerated = True Then
@@ -777,9 +777,9 @@ Public Class Page0
             ' generates all three drawings.
             If mPBsystem.pbInfo.PackageType <> 1 Then
                 tmpShopDrawingsPlaceHolder.Controls.Add(expSuctionHeader)
-                tmpShopDrawingsPlaceHolder.Controls.Add(Me.ParseControl("<br><br>"))
+                tmpShopDrawingsPlaceHolder.Controls.Add(New LiteralControl("<br><br>"))
                 tmpShopDrawingsPlaceHolder.Controls.Add(expDischargeHeader)
-                tmpShopDrawingsPlaceHolder.Controls.Add(Me.ParseControl("<br><br>"))
+                tmpShopDrawingsPlaceHolder.Controls.Add(New LiteralControl("<br><br>"))
 
             End If
             tmpShopDrawingsPlaceHolder.Controls.Add(expBaseAssembly)
@@ -1014,7 +1014,7 @@ Public Class Page0
 
             labelmarkup = New ImageButton
 
-            stardardlabel = Me.ParseControl("Standard Features - ")
+            stardardlabel = New LiteralControl("Standard Features - ")
 
             labelmarkup.ImageUrl = "~/img/button_questionmark.png"
             labelmarkup.ID = "ControllerStandardOptionsToolTip"
@@ -1029,8 +1029,8 @@ Public Class Page0
 
             ctlOptions.Controls.Add(stardardlabel)
             ctlOptions.Controls.Add(labelmarkup)
-            ctlOptions.Controls.Add(Me.ParseControl("<br>"))
-            ctlOptions.Controls.Add(Me.ParseControl("<br>"))
+            ctlOptions.Controls.Add(New LiteralControl("<br>"))
+            ctlOptions.Controls.Add(New LiteralControl("<br>"))
 
             For i = 0 To countexcludedoptions - 1
 
@@ -1062,7 +1062,7 @@ Public Class Page0
                 tmpChk.Text = sDescription
                 ctlOptions.Controls.Add(tmplabel)
                 ctlOptions.Controls.Add(tmpChk)
-                ctlOptions.Controls.Add(Me.ParseControl("<br>"))
+                ctlOptions.Controls.Add(New LiteralControl("<br>"))
             Next i
         End If
 

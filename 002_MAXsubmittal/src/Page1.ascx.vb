@@ -725,13 +725,14 @@ Public Class Page1
 
         'Get the total list price and convert to a control
         Dim sCode1 As String = "<br><br><div class='JRmdN'>Total Package List Price:&nbsp;&nbsp;&nbsp;<font size='3' color='#440000'>$" & ListPrice & "</font></div>"
-        ' ParseControl turns the markup into a control so it can sit in the placeholder after the
-        ' link.
-        Dim ctrl1 As Control = Me.ParseControl(sCode1)
+        ' The markup goes in as a literal control (ParseControl's result for markup without
+        ' server controls, which Mono's page compiler fails to build) so it can sit in the
+        ' placeholder after the link.
+        Dim ctrl1 As Control = New LiteralControl(sCode1)
 
         'Get textblock for tool tip and convert to a control
         Dim sCode0 As String = "<br><br><br><div class='JRsmN'><font color='#ff0066'>Note: Before viewing the submittal drawing please close any previously opened submittal preview windows.</font></div>"
-        Dim ctrl0 As Control = Me.ParseControl(sCode0)
+        Dim ctrl0 As Control = New LiteralControl(sCode0)
 
         'Check for a valid pump selection with a generated submittal drawing
         If ValidSelection = True And SubmittalDrawingGenerated Then
@@ -822,9 +823,9 @@ Public Class Page1
                 placeholder.Controls.Add(tmpHyperLink2)
                 ' Package types other than 1 get suction and discharge header links. Type 1 gets
                 ' only the base assembly link.
-                placeholder.Controls.Add(Me.ParseControl("<br><br>"))
+                placeholder.Controls.Add(New LiteralControl("<br><br>"))
                 placeholder.Controls.Add(tmpHyperLink3)
-                placeholder.Controls.Add(Me.ParseControl("<br><br>"))
+                placeholder.Controls.Add(New LiteralControl("<br><br>"))
             End If
 
 
@@ -1076,7 +1077,7 @@ Public Class Page1
         ' optional row exists.
         If intDataCount > 0 Then
             toolTipImage = New System.Web.UI.WebControls.ImageButton
-            itemControl = Me.ParseControl("Standard Features - ")
+            itemControl = New LiteralControl("Standard Features - ")
 
             toolTipImage.ImageUrl = "~/img/button_questionmark.png"
             toolTipImage.ID = "ControllerStandardOptionsToolTip"
@@ -1089,8 +1090,8 @@ Public Class Page1
 
             blockPlaceHolder.Controls.Add(itemControl)
             blockPlaceHolder.Controls.Add(toolTipImage)
-            blockPlaceHolder.Controls.Add(Me.ParseControl("<br>"))
-            blockPlaceHolder.Controls.Add(Me.ParseControl("<br>"))
+            blockPlaceHolder.Controls.Add(New LiteralControl("<br>"))
+            blockPlaceHolder.Controls.Add(New LiteralControl("<br>"))
 
             'Loop through each option
             For i = 0 To intDataCount - 1
@@ -1124,7 +1125,7 @@ Public Class Page1
 
                 blockPlaceHolder.Controls.Add(objLabel)
                 blockPlaceHolder.Controls.Add(objChkBox)
-                blockPlaceHolder.Controls.Add(Me.ParseControl("<br>"))
+                blockPlaceHolder.Controls.Add(New LiteralControl("<br>"))
 
             Next
         End If
