@@ -57,7 +57,8 @@ Public Class SiteTests
         Assert.Contains(pdf, site.Page)
     End Sub
 
-    ' M3: the shop drawings of the project: suction header, discharge header and base assembly, each linked.
+    ' M3: the shop drawings of the project: suction header, discharge header and base assembly, each linked, with
+    ' thumbnails of the drawings' proportions.
     <Fact>
     Public Sub ShopDrawingsAreLinkedImages()
         Dim site As SiteBrowser = SiteBrowser.Sized("Default.aspx", "ctlPage0")
@@ -68,6 +69,9 @@ Public Class SiteTests
             Dim link As Match = Regex.Match(site.Page, "ImageViewerSM\.aspx\?ImageName=(" & sheet & "_[1-9]\d*_\.gif)")
             Assert.True(link.Success, sheet)
             Assert.Equal("image/gif", SiteBrowser.Fetch("imgpreview/" & link.Groups(1).Value))
+            Using thumbnail As Image = Image.FromFile(Path.Combine(SiteDomain.Folder, "imgpreview", "Thumb" & link.Groups(1).Value))
+                Assert.Equal(New Size(720, 490), thumbnail.Size)
+            End Using
         Next
     End Sub
 

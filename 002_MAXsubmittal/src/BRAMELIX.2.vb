@@ -50,7 +50,7 @@ Partial Public Class BRAMELIX
         ' The image height is 0.68 of the width: 3000 × 0.68 = 2040.
         MXPAD.mxExportImageHeight = MXPAD.mxExportImageWidth * 0.68
         MXPAD.mxExportThumImageWidth = 720
-        MXPAD.mxExportThumImageHeight = MXPAD.mxExportImageWidth * 0.68
+        MXPAD.mxExportThumImageHeight = MXPAD.mxExportThumImageWidth * 0.68
         ' Every dimension, leader and title text below reads these MXDIM values, which are set
         ' here before SetDIMs runs.
         MXDIM.DIMTXT1 = 0.08
