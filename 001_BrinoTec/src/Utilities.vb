@@ -172,7 +172,7 @@ Public Class Utilities
     End Function
 
 
-    Public Function GetOpenedConnectionMSaccess(ByVal mDB As String) As OleDbConnection
+    Friend Function GetOpenedConnectionMSaccess(ByVal mDB As String) As OleDbConnection
         Dim myConnString As String = ConnectionString(mDB)
 
 
