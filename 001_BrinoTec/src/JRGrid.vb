@@ -156,8 +156,8 @@ Public Class JRGrid
                 ShortCutMenu.Show(Me, GetCellPosition(mLabel))
         End Select
     End Sub
-    Private Sub CustomButton_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ' Reports the row stored by the MouseDown that comes before the double-click.
+    Private Sub CustomButton_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Click
+        ' Reports the row stored by the MouseDown that comes before the double-click (or the right-click's Edit).
         RaiseEvent RowSelectedDoubleClick(_jrCurrentSelectedRow)
     End Sub
     Private Sub SelectKeyColumnValue(ByVal mRow As Integer)
@@ -371,6 +371,7 @@ Public Class JRGrid
 
         ' Clearing keeps the control indexes lined up with row * visible columns + position.
         Panel1.Controls.Clear()
+        Panel2.Controls.Clear()
 
         ' Scrolling is off while cells are placed at Top = row * row height, and back on once all
         ' are added.

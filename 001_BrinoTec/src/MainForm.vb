@@ -242,7 +242,7 @@ Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnNewQuotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewQuotation.Click
+    Private Sub btnNewQuotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewQuotation.Click, mnuQuotes_New.Click
         Dim mSQLDataAccessLayer As New DataAccessLayer.SQLDataAccessLayer(CType(DBConnectionMode, DataAccessLayer.SQLDataAccessLayer.ConnectionMode))
         Dim mQuoteForm As New frmQuote
         mQuoteForm.ShowDialog(Me)

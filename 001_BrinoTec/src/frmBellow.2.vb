@@ -248,7 +248,7 @@ Partial Public Class frmBellow
 			' stored one.
 			If modMain.CurrentQuoteItem.QID = 0 And modMain.CurrentQuoteItem.QItemID = 0 Then
 				Dim newQuoteItem As New BusinessLogicLayer.QuoteItem(0, modMain.CurrentQuote.QuoteID, 0, modMain.CurrentQuoteItem.ProductData, modMain.CurrentQuoteItem.ProductProperties, modMain.CurrentQuoteItem.Quantity, modMain.CurrentQuoteItem.Price, modMain.CurrentQuoteItem.Weight)
-				Dim ID As Short = SQLDataLayer.CreateNewQuoteItem(newQuoteItem)
+				Dim ID As Integer = SQLDataLayer.CreateNewQuoteItem(newQuoteItem)
 			Else
 				Call SQLDataLayer.UpdateQuoteItem(modMain.CurrentQuoteItem)
 			End If

@@ -181,26 +181,26 @@ Public Class frmQuote
         End If
 
 
-        ' With no ship-to chosen, a blank ShipTo with ID 0 is built and nothing is saved, so the
-        ' dialog stays open.
+        ' With no ship-to chosen, the quote is saved with a blank ShipTo of ID 0.
         If _CurrentShipTo Is Nothing Then
             _CurrentShipTo = New ShipTo(0, _CurrentCustomer.CustomerID, "", "", "", "", "", "", "", "", "")
-        Else
-            If _CurrentQuote.QuoteID = 0 Then
-                'create quote in database
-                Dim NewQuote As New Quote(0, _CurrentCustomer.CustomerID, _CurrentShipTo.ShipToID, Date.Now, _CurrentQuote.DateShipped, _CurrentQuote.LeadTime, txtShipVia.Text, 0, txtProjectTag.Text, CInt(txtRevision.Text))
-                da.CreateNewQuote(NewQuote)
-
-            Else
-                Dim NewQuoteHeader As New Quote(_CurrentQuote.QuoteID, _CurrentCustomer.CustomerID, _CurrentShipTo.ShipToID, Date.Now, _CurrentQuote.DateShipped, _CurrentQuote.LeadTime, txtShipVia.Text, 0, txtProjectTag.Text, CInt(txtRevision.Text))
-
-                da.UpdateQuote(NewQuoteHeader)
-                _CurrentQuote = NewQuoteHeader
-            End If
-            DialogResult = System.Windows.Forms.DialogResult.OK
-            Close()
         End If
+        If _CurrentQuote.QuoteID = 0 Then
+            'create quote in database
+            Dim NewQuote As New Quote(0, _CurrentCustomer.CustomerID, _CurrentShipTo.ShipToID, Date.Now, _CurrentQuote.DateShipped, _CurrentQuote.LeadTime, txtShipVia.Text, 0, txtProjectTag.Text, CInt(txtRevision.Text))
+            da.CreateNewQuote(NewQuote)
 
+        Else
+            ' The extended price is the sum of the items' quantity × unit price.
+            Dim mTotalPrice As Single = 0
+            For Each mItem As QuoteItem In da.GetQuoteItems(" WHERE (QuoteID=" & _CurrentQuote.QuoteID & ")") : mTotalPrice += mItem.Quantity * mItem.Price : Next
+            Dim NewQuoteHeader As New Quote(_CurrentQuote.QuoteID, _CurrentCustomer.CustomerID, _CurrentShipTo.ShipToID, Date.Now, _CurrentQuote.DateShipped, _CurrentQuote.LeadTime, txtShipVia.Text, mTotalPrice, txtProjectTag.Text, CInt(txtRevision.Text))
+
+            da.UpdateQuote(NewQuoteHeader)
+            _CurrentQuote = NewQuoteHeader
+        End If
+        DialogResult = System.Windows.Forms.DialogResult.OK
+        Close()
 
     End Sub
 
