@@ -107,4 +107,75 @@ Public Class InternalModeTests
         Assert.Equal({"1", "First bellows", "2", "100", "5"}, items)
         Assert.Equal(5, headings)
     End Sub
+
+    ' B12: Quotes > New saves a quotation (customer, ship date picked in the calendar, lead time, ship via, tag; Save saves
+    ' it at once with no ship-to picked); Open Quote shows it again and saves the edits (a ship-to, the tag), with the items'
+    ' extended price as its total.
+    <Fact>
+    Public Sub QuotationsAreMadeAndEdited()
+        NewCustomer("Acme")
+        For Each name As String In {"Plant 1", "Plant 2"}
+            Da.CreateNewShipTo(New ShipTo(0, 1, name, "", "US", "", "", "", "", "", ""))
+        Next
+        Dim shipDate As New Date(2027, 5, 6)
+        OnForm(Of frmQuote)(Sub(f)
+                                f.cmbCustomerName.SelectedIndex = 0
+                                OnForm(Of frmCalendar)(Sub(c)
+                                                           c.MonthCalendar1.SetDate(shipDate)
+                                                           c.btnOK.PerformClick()
+                                                       End Sub)
+                                f.Button1.PerformClick()
+                                f.numWeeks.Value = 6
+                                f.txtShipVia.Text = "Truck"
+                                f.txtProjectTag.Text = "Tower A"
+                                f.btnOK.PerformClick()
+                                If f.Visible Then f.Close()
+                            End Sub)
+        Dim shown As String() = Nothing
+        InMainForm(Sub(m)
+                       m.mnuQuotes_New.PerformClick()
+                       Da.CreateNewQuoteItem(New QuoteItem(0, 1, 0, "Bellows", "Product=Bellow", 2, 150, 5))
+                       PickRow(m.JrGrid1, 0)
+                       OnForm(Of frmQuote)(Sub(f)
+                                               shown = {f.lblQuoteNumber.Text, f.cmbCustomerName.Text, f.cmbShipToName.Text, f.txtShipDate.Text, CStr(f.numWeeks.Value), f.txtShipVia.Text, f.txtProjectTag.Text}
+                                               f.cmbShipToName.SelectedIndex = 1
+                                               f.txtProjectTag.Text = "Tower B"
+                                               f.btnOK.PerformClick()
+                                           End Sub)
+                       m.btnOpenQuote.PerformClick()
+                   End Sub)
+        Assert.Equal({"QFLH000001", "Acme", "", shipDate.ToShortDateString(), "6", "Truck", "Tower A"}, shown)
+        Dim quote As Quote = Da.GetQuotes("")(0)
+        Assert.Equal({"2", "Tower B", CStr(shipDate), "6", "300"}, {CStr(quote.ShipToID), quote.ProjectTag, CStr(quote.DateShipped), CStr(quote.LeadTime), CStr(quote.TotalPrice)})
+    End Sub
+
+    ' B15: in a new quotation, New Ship To adds an address for the customer chosen and edits it; the quotation then picks it.
+    <Fact>
+    Public Sub ShipToAddressesAreAddedEditedAndPickedInAQuotation()
+        NewCustomer("Acme")
+        NewCustomer("Beta")
+        Dim shipTos As String() = Nothing, customer As String = Nothing, address As String = Nothing
+        OnForm(Of frmQuote)(Sub(q)
+                                q.cmbCustomerName.SelectedIndex = 1
+                                OnForm(Of frmShipTos)(Sub(f)
+                                                          customer = f.cmbCustomer.Text
+                                                          f.txtName.Text = "Dock 4"
+                                                          f.txtAddress.Text = "4 Pier Rd"
+                                                          f.btnSave.PerformClick()
+                                                          f.txtAddress.Text = "5 Pier Rd"
+                                                          f.btnSave.PerformClick()
+                                                          f.btnClose.PerformClick()
+                                                      End Sub)
+                                q.btnNewShipTo.PerformClick()
+                                shipTos = q.cmbShipToName.Items.Cast(Of String)().ToArray()
+                                q.cmbShipToName.SelectedIndex = 0
+                                address = q.lblShipAddress.Text
+                                q.btnCancel.PerformClick()
+                            End Sub)
+        InMainForm(Sub(m) m.btnNewQuotation.PerformClick())
+        Assert.Equal("Beta", customer)
+        Assert.Equal({"Dock 4"}, shipTos)
+        Assert.Equal("5 Pier Rd", address)
+        Assert.Equal(2, Da.GetShipTo("")(0).CustomerID)
+    End Sub
 End Class

@@ -423,7 +423,6 @@ Partial Class frmQuote
         Me.txtShipDate.Name = "txtShipDate"
         Me.txtShipDate.Size = New System.Drawing.Size(110, 21)
         Me.txtShipDate.TabIndex = 108
-        Me.txtShipDate.Visible = False
         '
         'Button1
         '
@@ -435,7 +434,6 @@ Partial Class frmQuote
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(23, 20)
         Me.Button1.TabIndex = 109
-        Me.Button1.Visible = False
         '
         'numWeeks
         '
