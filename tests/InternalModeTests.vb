@@ -14,12 +14,19 @@ Public Class InternalModeTests
             File.Delete(BinDir & "Data/" & name & ".mdb")
             Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & BinDir & "Data/" & name & ".mdb"), command As Mono.Data.Sqlite.SqliteCommand = connection.CreateCommand()
                 connection.Open()
-                command.CommandText = File.ReadAllText(BinDir & "Data/" & name & ".sql")
+                command.CommandText = File.ReadAllText(BinDir & "Data/" & name & ".sql") & If(name = "FLEXmaster", "INSERT INTO sqlite_sequence VALUES ('tblFLEXmaster_QuotationItems', 40000);", "")
                 command.ExecuteNonQuery()
             End Using
         Next
         modMain.RunMode = Globals.ApplicationMode.Internal
         modMain.DBConnectionMode = 1
+        ' what Main sets before the splash
+        modMain.ResolutionSF = 1
+        modMain.DocumentImageSize = New Drawing.Size(816, 1056)
+        modMain.ATTR.PipeGrowthMinTempID = 7
+        modMain.ATTR.PipeGrowthMaxTempID = 14
+        modMain.ATTR.PipeGrowthPipeRun = 100
+        modMain.ATTR.PipeGrowthPipeMat = "matCS"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -177,5 +184,64 @@ Public Class InternalModeTests
         Assert.Equal({"Dock 4"}, shipTos)
         Assert.Equal("5 Pier Rd", address)
         Assert.Equal(2, Da.GetShipTo("")(0).CustomerID)
+    End Sub
+
+    ' The design whose parts Data\FLEXParts.sql holds: 6", 150 psi, 300 F, 1" compression, 304 bellows, 150# RF ends.
+    Private Shared Sub Design(f As frmBellow)
+        f.cmbPipeSize.SelectedItem = "6"
+        f.txtWorkingPressure.Text = "150"
+        f.txtTemperature.Text = "300"
+        f.txtCompression.Text = "1"
+        f.cmbBellowMaterial.SelectedIndex = 1
+        Application.DoEvents()
+    End Sub
+
+    ' B10: in Internal mode frmBellow lists the design's bill of materials from FLEXParts and its total cost.
+    <Fact>
+    Public Sub BellowDesignShowsItsBillOfMaterialsAndCost()
+        Dim bom As String() = Nothing, cost As String = Nothing
+        OnForm(Of frmBellow)(Sub(f)
+                                 Design(f)
+                                 bom = f.grdBOM.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
+                                 cost = f.lblTotalCost.Text
+                                 f.btnCancel.PerformClick()
+                             End Sub)
+        Handle(New FlexSizer, "lnkBellowDesign_LinkClicked", Nothing)
+        Assert.Equal({"1", "FLG-SO-6-150RF-CS", "6"" 150# RF slip-on flange, carbon steel", "48.5", "2",
+                      "2", "SHT-304", "304 stainless sheet, ply 1", "31.25", "1",
+                      "3", "SHT-304", "304 stainless sheet, ply 2", "31.25", "1"}, bom)
+        Assert.Equal("$159.5", cost)
+    End Sub
+
+    ' B13: New Quotation Item designs a bellows in frmBellow and saves it as an item of the quote picked; the item grid's
+    ' Edit opens it again in frmBellow, whose Save updates it. (Item IDs start past 32767, the largest Short.)
+    <Fact>
+    Public Sub QuotationItemsAreMadeInFrmBellowAndEdited()
+        NewCustomer("Acme")
+        Da.CreateNewQuote(New Quote(0, 1, 0, Date.Now, Date.Now, 3, "", 0, "Tower A", 0))
+        Dim added As String() = Nothing, edited As String() = Nothing, shown As String() = Nothing
+        InMainForm(Sub(m)
+                       PickRow(m.JrGrid1, 0)
+                       OnForm(Of frmBellow)(Sub(f)
+                                                Design(f)
+                                                f.txtQuantity.Text = "2"
+                                                f.txtPrice.Text = "1500"
+                                                f.btnOK.PerformClick()
+                                            End Sub)
+                       m.btnNewQuotationItem.PerformClick()
+                       added = m.JrGrid2.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
+                       PickRow(m.JrGrid2, 0)
+                       OnForm(Of frmBellow)(Sub(f)
+                                                shown = {f.cmbPipeSize.Text, f.txtWorkingPressure.Text, f.cmbBellowMaterial.Text, f.txtQuantity.Text, f.txtPrice.Text}
+                                                f.txtPrice.Text = "1750"
+                                                f.btnOK.PerformClick()
+                                            End Sub)
+                       m.JrGrid2.mnuEdit.PerformClick()
+                       edited = m.JrGrid2.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
+                   End Sub)
+        Assert.Equal({"1", "XJSPECIAL 6"" x 8.27"" SS XJ", "2", "1500"}, {added(0), added(1).Split(vbLf(0))(0), added(2), added(3)})
+        Assert.Equal({"6", "150", "Stainless Steel 304", "2", "1500"}, shown)
+        Assert.Equal("1750", edited(3))
+        Assert.Equal(40001, Da.GetQuoteItems("")(0).QItemID)
     End Sub
 End Class
