@@ -22,11 +22,7 @@ Public Class InternalModeTests
         modMain.DBConnectionMode = 1
         ' what Main sets before the splash
         modMain.ResolutionSF = 1
-        modMain.DocumentImageSize = New Drawing.Size(816, 1056)
-        modMain.ATTR.PipeGrowthMinTempID = 7
-        modMain.ATTR.PipeGrowthMaxTempID = 14
-        modMain.ATTR.PipeGrowthPipeRun = 100
-        modMain.ATTR.PipeGrowthPipeMat = "matCS"
+        modMain.DocumentImageSize = New Size(816, 1056)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
