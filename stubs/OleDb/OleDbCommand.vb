@@ -1,5 +1,5 @@
 ' Stands in for System.Data.OleDb.OleDbCommand (Microsoft Access SQL through ACE OLE DB): runs the statement on the
-' connection's SQLite file, bridging the Access SQL that the program's statements use and SQLite words otherwise.
+' connection's SQLite file, bridging where the program's Access SQL and SQLite's differ.
 Imports System.Text.RegularExpressions
 
 Namespace Global.System.Data.OleDb
