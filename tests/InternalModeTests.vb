@@ -1,6 +1,3 @@
-Imports BrinoTec
-Imports BrinoTec.BusinessLogicLayer
-
 ' BrinoTec's Internal mode: Data\FLEXmaster.mdb and Data\FLEXParts.mdb beside the exe (SQLite files made from the schema
 ' scripts that ship in Data\), read and written through the Access stand-in (stubs/OleDb) in Local mode.
 Public Class InternalModeTests

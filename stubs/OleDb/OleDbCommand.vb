@@ -1,6 +1,5 @@
 ' Stands in for System.Data.OleDb.OleDbCommand (Microsoft Access SQL through ACE OLE DB): runs the statement on the
 ' connection's SQLite file, bridging where the program's Access SQL and SQLite's differ.
-Imports System.Text.RegularExpressions
 
 Namespace Global.System.Data.OleDb
     Friend Class OleDbCommand
@@ -40,11 +39,11 @@ Namespace Global.System.Data.OleDb
             ' Access's @@IDENTITY is SQLite's last_insert_rowid() (the last AutoNumber of this connection).
             Dim sql As String = CommandText.Replace("@@IDENTITY", "last_insert_rowid()")
             ' Access takes "UPDATE t SET t.column=..."; SQLite names no table in an UPDATE's columns.
-            Dim update As Match = Regex.Match(sql, "^\s*UPDATE\s+(\w+)", RegexOptions.IgnoreCase)
+            Dim update As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(sql, "^\s*UPDATE\s+(\w+)", Text.RegularExpressions.RegexOptions.IgnoreCase)
             If update.Success Then sql = sql.Replace(update.Groups(1).Value & ".", "")
             ' A date written into the SQL as text in the locale's form is a date to Access; SQLite's date columns hold
             ' it as yyyy-MM-dd HH:mm:ss.
-            sql = Regex.Replace(sql, "'([^']*)'", Function(m) If(IsDate(m.Groups(1).Value), "'" & CDate(m.Groups(1).Value).ToString("yyyy-MM-dd HH:mm:ss") & "'", m.Value))
+            sql = Text.RegularExpressions.Regex.Replace(sql, "'([^']*)'", Function(m) If(IsDate(m.Groups(1).Value), "'" & CDate(m.Groups(1).Value).ToString("yyyy-MM-dd HH:mm:ss") & "'", m.Value))
             _Command.Connection = Connection.Sqlite
             _Command.CommandText = sql
             Return _Command
