@@ -4,7 +4,7 @@ Public Class InternalModeTests
     Implements IDisposable
 
     Private ReadOnly Da As New DataAccessLayer.SQLDataAccessLayer(DataAccessLayer.SQLDataAccessLayer.ConnectionMode.Local)
-    Private ReadOnly RunMode As Globals.ApplicationMode = modMain.RunMode
+    Private ReadOnly RunMode As BrinoTec.Globals.ApplicationMode = modMain.RunMode
 
     Public Sub New()
         For Each name As String In {"FLEXmaster", "FLEXParts"}
@@ -15,7 +15,7 @@ Public Class InternalModeTests
                 command.ExecuteNonQuery()
             End Using
         Next
-        modMain.RunMode = Globals.ApplicationMode.Internal
+        modMain.RunMode = BrinoTec.Globals.ApplicationMode.Internal
         modMain.DBConnectionMode = 1
         ' what Main sets before the splash
         modMain.ResolutionSF = 1
