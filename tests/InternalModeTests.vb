@@ -179,6 +179,36 @@ Public Class InternalModeTests
         Assert.Equal(2, Da.GetShipTo("")(0).CustomerID)
     End Sub
 
+    ' B16: a quotation's document link writes Preview\<QuoteNumber>.pdf, a page (its picture) for every four items, and
+    ' opens it in the PDF viewer that App Paths\AcroRd32.exe names (stubs/AcroRd32, set by start-desktop).
+    <Fact>
+    Public Sub QuoteDocumentIsWrittenAsPdfAndOpened()
+        NewCustomer("Acme")
+        Da.CreateNewQuote(New Quote(0, 1, 0, Date.Now, Date.Now, 3, "", 0, "Tower A", 0))
+        For item As Integer = 1 To 5
+            Da.CreateNewQuoteItem(New QuoteItem(0, 1, 0, "Bellows " & item, "Product=Bellow", 1, 100, 5))
+        Next
+        Dim pdf As String = BinDir & "Preview/QFLH000001.pdf"
+        File.Delete(pdf)
+        InMainForm(Sub(m)
+                       PickRow(m.JrGrid1, 0)
+                       OnForm(Of frmQuote)(Sub(f)
+                                               Handle(f, "LinkLabel1_LinkClicked")
+                                               f.Close()
+                                           End Sub)
+                       m.btnOpenQuote.PerformClick()
+                   End Sub)
+        Dim viewer As String = WaitForWindow("QFLH000001.pdf.*")
+        Xdotool("windowkill " & viewer)
+        Assert.NotEqual("", viewer)
+        Dim info As New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(info)
+            Dim pages = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0))
+            Assert.Equal({"1", "2"}, pages.ToArray())
+        End Using
+        Assert.Empty(Directory.GetFiles(BinDir & "Preview", "*.emf"))
+    End Sub
+
     ' The design whose parts Data\FLEXParts.sql holds: 6", 150 psi, 300 F, 1" compression, 304 bellows, 150# RF ends.
     Private Shared Sub Design(f As frmBellow)
         f.cmbPipeSize.SelectedItem = "6"
