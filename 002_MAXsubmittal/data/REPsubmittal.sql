@@ -61,7 +61,6 @@ CREATE TABLE qryAssemblyParts (SubassemblyID INTEGER, SortNumber INTEGER, BlockN
 CREATE TABLE tblMisc (BLKNAME TEXT UNIQUE, BLKDESC TEXT, "1" TEXT, "2" TEXT, "3" TEXT, "4" TEXT, "1cps" TEXT, "2cps" TEXT, "3cps" TEXT, "4cps" TEXT);
 CREATE TABLE tblFittings AS SELECT * FROM tblMisc;
 CREATE TABLE tblCI_Pumps AS SELECT * FROM tblMisc;
-CREATE TABLE tblKV_Pumps AS SELECT * FROM tblMisc;
 CREATE TABLE tbl1531_Pumps AS SELECT * FROM tblMisc;
 CREATE TABLE tblMotorBaldor AS SELECT * FROM tblMisc;
 
