@@ -232,7 +232,7 @@ Public Class SiteDomain
     Public Shared ReadOnly Folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www", "wwwroot", "MAXsubmittal")
 
     Public Shared Function Create() As SiteDomain
-        Dim setup As New AppDomainSetup With {.ApplicationBase = Folder, .PrivateBinPath = "bin", .ConfigurationFile = Path.Combine(Folder, "web.config")}
+        Dim setup As New AppDomainSetup With {.ApplicationBase = Folder & "/", .PrivateBinPath = "bin", .ConfigurationFile = Path.Combine(Folder, "web.config")}
         Dim domain As AppDomain = AppDomain.CreateDomain("site", Nothing, setup)
         Return CType(domain.CreateInstanceFromAndUnwrap(GetType(SiteDomain).Assembly.Location, GetType(SiteDomain).FullName), SiteDomain)
     End Function
