@@ -165,6 +165,7 @@ Public Class LocalUtilities
 
 
             If CopyToFile.Exists Then
+                BackupFile.Directory.Create()
                 If BackupFile.Exists Then
                     '*** This file is already backup up.
                     '*** TRY new filename

@@ -196,6 +196,7 @@ Public Class ServerUtilities
             'Delete old file if exists. Replace with new File.
             Dim localFullPath As String
             localFullPath = CopyToFolderName & FileName
+            IO.Directory.CreateDirectory(CopyToFolderName)
             If Dir(localFullPath) <> "" Then
                 Kill(localFullPath)
             End If
@@ -264,11 +265,11 @@ Public Class ServerUtilities
         Call SetServicePoint()
         mFileSize = BRIVEMEXWebService.GetFileBytes(CopyFromFolderName & FileName, ServerKey)
         Try
-            For i = 0 To mFileSize Step intDownloadLength
+            For i = 0 To mFileSize - 1 Step intDownloadLength
 
                 'Calculate Bytes To Copy
-                If mFileSize < intDownloadLength Then
-                    lngBytesToCopy = mFileSize
+                If mFileSize - i < intDownloadLength Then
+                    lngBytesToCopy = mFileSize - i
                 Else : lngBytesToCopy = intDownloadLength
                 End If
 
