@@ -183,7 +183,8 @@ Public Class ServerUtilities
             Call SetServicePoint()
             ar = BRIVEMEXWebService.BeginDownloadFile(CopyFromFolderName & FileName, ServerKey, "XJsizer", cb, ar)
 
-            ar.AsyncWaitHandle.WaitOne(6000, False)
+            ' Mono completes the call through this form's thread, so it waits pumping messages.
+            Do Until ar.AsyncWaitHandle.WaitOne(10, False) : Application.DoEvents() : Loop
             Dim blIsCompleted As Boolean = ar.IsCompleted
 
             Call SetServicePoint()
@@ -278,7 +279,7 @@ Public Class ServerUtilities
                 Call SetServicePoint()
                 Dim ar As System.IAsyncResult = BRIVEMEXWebService.BeginDownloadBytes(CopyFromFolderName & FileName, i, lngBytesToCopy, ServerKey, Nothing, Nothing)
 
-                ar.AsyncWaitHandle.WaitOne(3000, False)
+                Do Until ar.AsyncWaitHandle.WaitOne(10, False) : Application.DoEvents() : Loop
                 Call SetServicePoint()
                 mFileBytes = BRIVEMEXWebService.EndDownloadBytes(ar)
                 '------------------------------------------------------------

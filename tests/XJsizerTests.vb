@@ -1,0 +1,193 @@
+Imports XJsizer
+
+' XJsizer's jobs against the update-service stand-in that tests/run starts (start-services) on 127.0.0.1:8080.
+' The program's folder is bin/ (beside BrinoTec.exe); the registry lives under the HOME that tests/run sets.
+Public Class XJsizerTests
+    Private Shared ReadOnly Bin As String = BinDir & "/"
+    Private Shared ReadOnly Service As String = Path.Combine(Bin, "www", "XJsizerWebService")
+    Private Shared ReadOnly Users As String = Path.Combine(Service, "App_Data", "users.txt")
+
+    Shared Sub New()
+        ' XJsizer appends file names to its folder, which ends in "/" when it runs on its own but not in xunit's domain.
+        GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(AppDomain.CurrentDomain).ApplicationBase = Bin
+    End Sub
+
+    Public Sub New()
+        BRIVEMEXWebService.Url = "http://127.0.0.1:8080/XJsizerWebService/XJsizerService.asmx" ' as XJsizer.exe.config says
+        SoftwareVersion = "3.5.1.7"
+    End Sub
+
+    ' X1: without BrinoTec.exe beside it XJsizer only says "Application missing." (its message box, traced by mono).
+    <Fact>
+    Public Sub X1_WithoutBrinoTecTheApplicationIsMissing()
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        File.Copy(Bin & "XJsizer.exe", Path.Combine(dir, "XJsizer.exe"))
+        Dim psi As New ProcessStartInfo("mono", "--trace=M:System.Windows.Forms.MessageBox:Show XJsizer.exe") With
+            {.WorkingDirectory = dir, .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(psi)
+            Dim shown = Task.Run(Function()
+                                     Dim line As String
+                                     Do : line = p.StandardOutput.ReadLine() : Loop Until line Is Nothing OrElse line.Contains("ENTER")
+                                     Return line
+                                 End Function)
+            shown.Wait(60000)
+            p.Kill()
+            Assert.Contains(":Application missing.], [STRING:", shown.Result)
+            Directory.Delete(dir, True)
+        End Using
+    End Sub
+
+    ' X2: frmRegistration shows Submit only after "I Accept", refuses an empty field and Exit aborts; the details
+    ' it takes are registered on the service and written to the registry.
+    <Fact>
+    Public Sub X2_FirstRunRegistersTheUser()
+        Using form As New frmRegistration
+            form.Show()
+            Assert.False(form.btnCancel.Visible)
+            form.optAccept.Checked = True
+            Assert.True(form.btnCancel.Visible)
+            Assert.Equal({"Please complete the <User Name> field."}, Answered(AddressOf form.btnCancel.PerformClick))
+            Assert.Equal(DialogResult.None, form.DialogResult)
+            form.btnExit.PerformClick()
+            Assert.Equal(DialogResult.Abort, form.DialogResult)
+        End Using
+        Using form As New frmRegistration
+            form.Show()
+            For Each box In {form.txtUserName, form.txtJobTitle, form.txtUserEmail, form.txtUserPhone, form.txtUserFax, form.txtUserCompanyName, form.txtTypeBusiness, form.txtCity, form.txtState, form.txtCountry}
+                box.Text = box.Name.Substring(3)
+            Next
+            form.optAccept.Checked = True
+            form.btnCancel.PerformClick()
+            Assert.Equal(DialogResult.OK, form.DialogResult)
+        End Using
+        RegistryCode = GenerateRegistryCode()
+        Assert.True(RegisterUser(LocalUserInfo, RegistryCode, SoftwareVersion))
+        Assert.Contains(RegistryCode & vbTab & "1" & vbTab & "3.5.1.7" & vbTab & "UserName|JobTitle|UserEmail|UserPhone|UserFax|UserCompanyName|TypeBusiness|City|State|Country", File.ReadAllLines(Users))
+        Using key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\XJsizer")
+            Assert.Equal({RegistryCode, "UserName", "Country"}, {"AppRegCode", "UserName", "Country"}.Select(Function(v) CStr(key.GetValue(v))).ToArray())
+        End Using
+    End Sub
+
+    ' X3: the registered user is verified; a blocked code and a code the service does not know are refused.
+    <Fact>
+    Public Sub X3_NextRunVerifiesTheUser()
+        Register()
+        Assert.Equal(-1S, VerifyUser())
+        File.WriteAllLines(Users, File.ReadAllLines(Users).Select(Function(l) If(l.StartsWith(RegistryCode & vbTab), l.Replace(vbTab & "1" & vbTab, vbTab & "2" & vbTab), l)))
+        Assert.Equal({"Can not run the XJsizer. Please contact SelneNo (Toll Free: 1.800.555.0199)."}, Answered(Sub() Assert.Equal(0S, VerifyUser())))
+        RegistryCode = GenerateRegistryCode()
+        Assert.Equal({"Could not verify the user. Please try again."}, Answered(Sub() Assert.Equal(0S, VerifyUser())))
+    End Sub
+
+    ' X4: an update on the service is offered; Skip and Exit leave it alone, Install downloads it (70 000 bytes
+    ' in three chunks), replaces the file (the old one backed up) and moves the header to History.
+    <Fact>
+    Public Sub X4_InstallsAnUpdate()
+        Register()
+        Dim payload(69999) As Byte
+        Call New Random(4).NextBytes(payload)
+        Offer("xjtest.xml", Nothing)
+        File.WriteAllText(Bin & "xjtest.txt", "old")
+        Offer("xjtest.xml", payload)
+        Try
+            Assert.Equal(DialogResult.Cancel, ShowAndClick("btnCancel"))
+            Assert.Equal(DialogResult.Abort, ShowAndClick("btnExit"))
+            Assert.Equal("old", File.ReadAllText(Bin & "xjtest.txt"))
+            Assert.Equal(DialogResult.OK, ShowAndClick("cmdDownload"))
+            Assert.Equal(payload, File.ReadAllBytes(Bin & "xjtest.txt"))
+            Assert.Equal("old", File.ReadAllText(Bin & "Updates/Backup/xjtest.txt"))
+            Assert.True(File.Exists(Bin & "Updates/History/xjtest.xml"))
+            Assert.False(File.Exists(Bin & "Updates/Headers/xjtest.xml"))
+        Finally
+            Offer("xjtest.xml", Nothing)
+        End Try
+    End Sub
+
+    ' X5: Main starts BrinoTec.exe 777 from beside XJsizer (its splash shows) when XJsizer closes with OK (nothing to
+    ' update) or Skip.
+    <Fact>
+    Public Sub X5_OkAndSkipStartBrinoTec()
+        Assert.True(File.Exists(Bin & "BrinoTec.exe")) ' without it Main would end the test run
+        SoftwareVersion = FileVersionInfo.GetVersionInfo(Bin & "BrinoTec.exe").FileVersion
+        Register()
+        For Each skip In {False, True}
+            If skip Then Offer("xjtest5.xml", {1})
+            Dim skipped As Boolean
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick, Sub() If frmMain.Visible AndAlso frmMain.cmdDownload.Visible Then t.Stop() : skipped = True : frmMain.btnCancel.PerformClick()
+                t.Start()
+                modMain.Main()
+            End Using
+            Offer("xjtest5.xml", Nothing)
+            Assert.Equal(skip, skipped)
+            Dim brinoTec As Integer = BrinoTecProcess()
+            Assert.NotEqual(0, brinoTec)
+            Assert.NotEqual("", WaitForWindow("FlexSizer"))
+            Process.GetProcessById(brinoTec).Kill()
+        Next
+    End Sub
+
+    ' Registers a new user through modMain, as frmXJsizer does after frmRegistration, and keeps the code.
+    Private Shared Sub Register()
+        LocalUserInfo = New UserInformation With {.UserName = "Ann Smith", .JobTitle = "Engineer", .UserEmail = "ann@example.com",
+            .Phone = "555-0100", .Fax = "555-0101", .CompanyName = "Acme Piping", .TypeOfBusiness = "Contractor", .City = "Springfield", .State = "NY", .Country = "USA"}
+        RegistryCode = GenerateRegistryCode()
+        Assert.True(RegisterUser(LocalUserInfo, RegistryCode, SoftwareVersion))
+    End Sub
+
+    ' Puts an update (header + file copied over xjtest.txt) on the service, or takes it away (and the local copies).
+    Private Shared Sub Offer(header As String, payload As Byte())
+        Dim folder As String = Path.Combine(Service, "Updates", "XJsizer")
+        If payload Is Nothing Then
+            File.Delete(Path.Combine(folder, "Headers", header))
+            File.Delete(Path.Combine(folder, "Files", header & ".bin"))
+            File.Delete(Bin & "xjtest.txt")
+            If Directory.Exists(Bin & "Updates") Then Directory.Delete(Bin & "Updates", True)
+            Return
+        End If
+        File.WriteAllBytes(Path.Combine(folder, "Files", header & ".bin"), payload)
+        File.WriteAllText(Path.Combine(folder, "Headers", header), "<XJsizerUpdate><Header><HeaderText>Test</HeaderText><Version>" & String.Join(".", SoftwareVersion.Split("."c).Take(2)) & "</Version></Header>" &
+            "<UpdateAction><Type>101</Type><Action>1</Action><FromFileName>" & header & ".bin</FromFileName><FromTableName>-</FromTableName>" &
+            "<ToFileName>xjtest.txt</ToFileName><ToTableName>-</ToTableName></UpdateAction></XJsizerUpdate>")
+    End Sub
+
+    ' Shows a new frmXJsizer (its Activated does the work) and clicks the button once updates are offered.
+    Private Shared Function ShowAndClick(button As String) As DialogResult
+        frmMain = New frmXJsizer
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub() If frmMain.cmdDownload.Visible Then t.Stop() : CType(frmMain.Controls.Find(button, True)(0), Button).PerformClick()
+            t.Start()
+            Return frmMain.ShowDialog()
+        End Using
+    End Function
+
+    ' Runs the action while a timer closes each message box that it opens; gives their texts.
+    Private Shared Function Answered(action As Action) As String()
+        Dim texts As New List(Of String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each box In Application.OpenForms.OfType(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                       texts.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                                       box.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return texts.ToArray()
+    End Function
+
+    ' The id of a running "BrinoTec.exe 777" of bin/ (0 if none shows within 10 s).
+    Private Shared Function BrinoTecProcess() As Integer
+        For i = 1 To 100
+            For Each pid In Directory.GetDirectories("/proc").Select(AddressOf Path.GetFileName).Where(Function(n) n.All(AddressOf Char.IsDigit))
+                Try
+                    Dim args As String() = File.ReadAllText("/proc/" & pid & "/cmdline").Split(ChrW(0))
+                    If args.Contains(Bin & "BrinoTec.exe") AndAlso args.Contains("777") Then Return CInt(pid)
+                Catch ex As IOException
+                End Try
+            Next
+            Threading.Thread.Sleep(100)
+        Next
+    End Function
+End Class
