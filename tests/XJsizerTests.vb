@@ -3,14 +3,9 @@ Imports XJsizer
 ' XJsizer's jobs against the update-service stand-in that tests/run starts (start-services) on 127.0.0.1:8080.
 ' The program's folder is bin/ (beside BrinoTec.exe); the registry lives under the HOME that tests/run sets.
 Public Class XJsizerTests
-    Private Shared ReadOnly Bin As String = BinDir & "/"
+    Private Shared ReadOnly Bin As String = BinDir
     Private Shared ReadOnly Service As String = Path.Combine(Bin, "www", "XJsizerWebService")
     Private Shared ReadOnly Users As String = Path.Combine(Service, "App_Data", "users.txt")
-
-    Shared Sub New()
-        ' XJsizer appends file names to its folder, which ends in "/" when it runs on its own but not in xunit's domain.
-        GetType(AppDomain).GetProperty("SetupInformationNoCopy", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(AppDomain.CurrentDomain).ApplicationBase = Bin
-    End Sub
 
     Public Sub New()
         BRIVEMEXWebService.Url = "http://127.0.0.1:8080/XJsizerWebService/XJsizerService.asmx" ' as XJsizer.exe.config says
