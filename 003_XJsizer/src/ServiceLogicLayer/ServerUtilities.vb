@@ -183,7 +183,8 @@ Public Class ServerUtilities
             Call SetServicePoint()
             ar = BRIVEMEXWebService.BeginDownloadFile(CopyFromFolderName & FileName, ServerKey, "XJsizer", cb, ar)
 
-            ar.AsyncWaitHandle.WaitOne(6000, False)
+            ' Mono completes the call through this form's thread, so it waits pumping messages.
+            Do Until ar.AsyncWaitHandle.WaitOne(10, False) : Application.DoEvents() : Loop
             Dim blIsCompleted As Boolean = ar.IsCompleted
 
             Call SetServicePoint()
@@ -196,6 +197,7 @@ Public Class ServerUtilities
             'Delete old file if exists. Replace with new File.
             Dim localFullPath As String
             localFullPath = CopyToFolderName & FileName
+            IO.Directory.CreateDirectory(CopyToFolderName)
             If Dir(localFullPath) <> "" Then
                 Kill(localFullPath)
             End If
@@ -264,11 +266,11 @@ Public Class ServerUtilities
         Call SetServicePoint()
         mFileSize = BRIVEMEXWebService.GetFileBytes(CopyFromFolderName & FileName, ServerKey)
         Try
-            For i = 0 To mFileSize Step intDownloadLength
+            For i = 0 To mFileSize - 1 Step intDownloadLength
 
                 'Calculate Bytes To Copy
-                If mFileSize < intDownloadLength Then
-                    lngBytesToCopy = mFileSize
+                If mFileSize - i < intDownloadLength Then
+                    lngBytesToCopy = mFileSize - i
                 Else : lngBytesToCopy = intDownloadLength
                 End If
 
@@ -277,7 +279,7 @@ Public Class ServerUtilities
                 Call SetServicePoint()
                 Dim ar As System.IAsyncResult = BRIVEMEXWebService.BeginDownloadBytes(CopyFromFolderName & FileName, i, lngBytesToCopy, ServerKey, Nothing, Nothing)
 
-                ar.AsyncWaitHandle.WaitOne(3000, False)
+                Do Until ar.AsyncWaitHandle.WaitOne(10, False) : Application.DoEvents() : Loop
                 Call SetServicePoint()
                 mFileBytes = BRIVEMEXWebService.EndDownloadBytes(ar)
                 '------------------------------------------------------------
