@@ -264,7 +264,7 @@ Public Class SiteDomain
         package.PricePackage()
         result.Add(package.pbInfo.TotalPackagePrice.ToString())
         result.Add(package.ProjectID.Substring(2))
-        result.AddRange(Directory.GetFiles(Path.Combine(Folder, "imgpreview"), "*" & package.ProjectID & "_.gif").Select(AddressOf Path.GetFileName))
+        result.AddRange(Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "imgpreview"), "*" & package.ProjectID & "_.gif").Select(AddressOf Path.GetFileName))
         Return result.ToArray()
     End Function
 
