@@ -55,11 +55,29 @@ Friend Module TestUi
                         End Sub, Function(f) f.GetType().Name = "DialogForm")
     End Sub
 
-    ' Calls a form's private event handler as the control's event would.
+    ' Runs the action while a timer closes each message box that it opens; gives their texts.
+    Friend Function Answered(action As Action) As String()
+        Dim texts As New List(Of String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each box In Application.OpenForms.OfType(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                       texts.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                                       box.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return texts.ToArray()
+    End Function
+
+    ' Calls a form's private event handler as the control's event would. A message box that it shows fails the test.
     Friend Function Handle(target As Object, handler As String, Optional e As EventArgs = Nothing) As Object
         Failure = Nothing
-        Dim result As Object = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {target, e})
+        Dim result As Object = Nothing
+        Dim boxes As String() = Answered(Sub() result = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {target, e}))
         If Failure IsNot Nothing Then Throw Failure
+        Assert.Empty(boxes)
         Return result
     End Function
 End Module

@@ -1,7 +1,7 @@
-Imports XJsizer
-
 ' XJsizer's jobs against the update-service stand-in that tests/run starts (start-services) on 127.0.0.1:8080.
-' The program's folder is bin/ (beside BrinoTec.exe); the registry lives under the HOME that tests/run sets.
+' The program's folder is bin/ (beside BrinoTec.exe); the registry lives under the HOME that tests/run sets. The tests
+' stand in XJsizer's namespace, so that its names come before BrinoTec's.
+Namespace Global.XJsizer
 Public Class XJsizerTests
     Private Shared ReadOnly Bin As String = BinDir
     Private Shared ReadOnly Service As String = Path.Combine(Bin, "www", "XJsizerWebService")
@@ -156,22 +156,6 @@ Public Class XJsizerTests
         End Using
     End Function
 
-    ' Runs the action while a timer closes each message box that it opens; gives their texts.
-    Private Shared Function Answered(action As Action) As String()
-        Dim texts As New List(Of String)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   For Each box In Application.OpenForms.OfType(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
-                                       texts.Add(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
-                                       box.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            action()
-        End Using
-        Return texts.ToArray()
-    End Function
-
     ' The id of a running "BrinoTec.exe 777" of bin/ (0 if none shows within 10 s).
     Private Shared Function BrinoTecProcess() As Integer
         For i = 1 To 100
@@ -186,3 +170,4 @@ Public Class XJsizerTests
         Next
     End Function
 End Class
+End Namespace

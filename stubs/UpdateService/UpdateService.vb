@@ -1,7 +1,6 @@
 ' Stand-in for the SelneNo update / registration web service that XJsizer calls (WS_SELNENO.UpdateService).
 ' Users are kept in App_Data/users.txt, one per line: code, status (1 active, 2 blocked), version, REPinfo, tab-separated.
 ' Files are served from the app's folder: Updates/<application>/Headers and Updates/<application>/Files.
-Imports System.Web.Services
 
 <WebService(Namespace:="http://tempuri.org/XJsizerWebService/Service1")>
 Public Class UpdateService
