@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Text.RegularExpressions
-
 ' The booster-package site on this machine's web host (start-services: bin/www/wwwroot/MAXsubmittal on
 ' 127.0.0.1:8080, REPsubmittal on the SQL Server stand-in), driven as a browser drives it.
 Public Class SiteTests
