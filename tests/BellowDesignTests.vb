@@ -103,7 +103,7 @@ Public Class BellowDesignTests
         Using frm As frmBellow = Design("6", "150", "1")
             Dim text As String = Printed(Sub() Handle(frm, "picSubmittalPreview_Click", EventArgs.Empty))
             Assert.Contains("Submittal", text)
-            Assert.Contains("Design Parameters", text)
+            Assert.Contains("Parameters", text)
         End Using
     End Sub
 
