@@ -201,11 +201,7 @@ Public Class InternalModeTests
         Dim viewer As String = WaitForWindow("QFLH000001.pdf.*")
         Xdotool("windowkill " & viewer)
         Assert.NotEqual("", viewer)
-        Dim info As New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Dim pages = p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0))
-            Assert.Equal({"1", "2"}, pages.ToArray())
-        End Using
+        Assert.Equal({"1", "2"}, PdfImagePages(pdf))
         Assert.Empty(Directory.GetFiles(BinDir & "Preview", "*.emf"))
     End Sub
 

@@ -46,6 +46,7 @@ Public Class SiteTests
                       "CI-HEADER-DUP-D-3-1.5-2", "RV-KIT-S", "GAUGE-KIT"}, site.Column("grdBOM", 1))
         Dim pdf As String = Regex.Match(site.Page, "imgpreview/SubmittalPreview_[1-9]\d*_\.pdf").Value
         Assert.Equal("application/pdf", SiteBrowser.Fetch(pdf))
+        Assert.Equal({"1"}, PdfImagePages(Path.Combine(SiteDomain.Folder, pdf)))
 
         site.Open("Booster.aspx")
         site.Post("lstSystemFlow", "lstSystemFlow", "150 gpm")

@@ -27,6 +27,14 @@ Friend Module TestUi
         End Using
     End Function
 
+    ' The page of each picture in a PDF file (poppler's pdfimages).
+    Friend Function PdfImagePages(pdf As String) As String()
+        Dim info As New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(info)
+            Return p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0)).ToArray()
+        End Using
+    End Function
+
     Private Failure As Exception
 
     ' Runs work on the first open form of type T (that fits) once it shows, e.g. inside a ShowDialog that the
