@@ -147,10 +147,7 @@ Public Class BellowDesignTests
             Dim pdf As String = Directory.GetFiles(PrintedFolder).Except(before).FirstOrDefault()
             If pdf IsNot Nothing Then
                 Threading.Thread.Sleep(1000)
-                Dim info As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-                Using p As Process = Process.Start(info)
-                    Return p.StandardOutput.ReadToEnd()
-                End Using
+                Return Output("pdftotext", """" & pdf & """ -")
             End If
             Threading.Thread.Sleep(500)
         Next

@@ -18,21 +18,23 @@ Friend Module TestUi
         Return ""
     End Function
 
-    Friend Function Xdotool(args As String) As String
-        Dim info As New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+    ' What a program of this machine prints, once it has ended.
+    Friend Function Output(program As String, args As String) As String
+        Dim info As New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(info)
-            Dim output As String = p.StandardOutput.ReadToEnd()
+            Dim text As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
-            Return output.Trim()
+            Return text
         End Using
+    End Function
+
+    Friend Function Xdotool(args As String) As String
+        Return Output("xdotool", args).Trim()
     End Function
 
     ' The page of each picture in a PDF file (poppler's pdfimages).
     Friend Function PdfImagePages(pdf As String) As String()
-        Dim info As New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p As Process = Process.Start(info)
-            Return p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0)).ToArray()
-        End Using
+        Return Output("pdfimages", "-list """ & pdf & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0)).ToArray()
     End Function
 
     Private Failure As Exception
