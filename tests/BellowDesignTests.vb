@@ -25,10 +25,17 @@ Public Class BellowDesignTests
         Return frm
     End Function
 
-    ' B3: 6 in at 150 psi takes the spec rows of 8 convolutions rated 1.2 in, so 1 in of compression needs 7.
+    ' B3: 6 in at 150 psi takes the spec rows of 8 convolutions rated 1.2 in, so 1 in of compression needs 7; an axial
+    ' extension typed key by key stays as typed.
     <Fact>
     Public Sub SizingGivesTheSpecGeometryAndTheEjmaResults()
         Using frm As frmBellow = Design("6", "150", "1")
+            frm.Activate()
+            frm.txtAxialExtension.Focus()
+            frm.txtAxialExtension.SelectAll()
+            SendKeys.SendWait("0.25")
+            Assert.Equal("0.25", frm.txtAxialExtension.Text)
+            Assert.Equal(0.25F, frm.CurrentBellow.AxialExtension)
             Assert.Equal("", frm.lblValidation.Text)
             Assert.Equal({"7", "4.9", "8", "0.03"}, {frm.txtConvolutions.Text, frm.txtBFL.Text, frm.txtBellowOD.Text, frm.txtMaterialThickness.Text})
             Assert.Contains("Fatigue Life", frm.lblEJMACalculations_Labels.Text)
@@ -38,10 +45,13 @@ Public Class BellowDesignTests
         End Using
     End Sub
 
-    ' B3's checks: a size with no spec row for the pressure, and an empty required field, give their message and no CAD.
+    ' B3's checks: a size with no spec row for the pressure (with the submittal panel open), and an empty required field,
+    ' give their message and no CAD.
     <Fact>
     Public Sub SizingRefusesAMissingSpecRowAndAnEmptyField()
-        Using frm As frmBellow = Design("8", "150", "1")
+        Using frm As frmBellow = Design("6", "150", "1")
+            Handle(frm, "btnExpendSubmittal_Click", EventArgs.Empty)
+            frm.cmbPipeSize.SelectedItem = "8"
             Assert.StartsWith("Working Pressure exceeds allowable value for 8.625 inch", frm.lblValidation.Text)
             Assert.False(frm.btnCAD.Visible)
             frm.cmbPipeSize.SelectedItem = "6"
@@ -72,11 +82,37 @@ Public Class BellowDesignTests
         IO.File.Delete(file)
     End Sub
 
+    ' B4, B8: Cancel in the Save, CAD Drawing and Open dialogs leaves the saved file and the design's edits as they were.
+    <Fact>
+    Public Sub CancelInTheFileDialogsLeavesFileAndDesignAlone()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ebj")
+        Using frm As frmBellow = Design("4", "75", "0.5")
+            OnFileDialog(file)
+            Handle(frm, "btnOK_Click", EventArgs.Empty)
+            Dim saved As Byte() = IO.File.ReadAllBytes(file)
+            OnFileDialog(file)
+            Handle(frm, "btnOpen_Click", EventArgs.Empty)
+            frm.txtCompression.Text = "0.25"
+            For Each button As String In {"btnOK_Click", "btnCAD_Click", "btnOpen_Click"}
+                OnFileDialog(Nothing)
+                Handle(frm, button, EventArgs.Empty)
+            Next
+            Assert.Equal(saved, IO.File.ReadAllBytes(file))
+            Assert.Equal("0.25", frm.txtCompression.Text)
+        End Using
+        IO.File.Delete(file)
+    End Sub
+
     ' B5: carbon steel from 175 to 325 F grows 1.17 in per 100 ft, 2.34 in over 200 ft: 80 % compression, 20 % extension.
+    ' The MIN thermometer's bulb shows.
     <Fact>
     Public Sub PipeGrowthGivesCompressionAndExtensionBack()
+        Dim bulb As Color
         Using frm As frmBellow = Design("6", "150", "1")
             OnForm(Of frmPipeGrowth2)(Sub(f)
+                                          Dim shown As New Bitmap(f.grpMIN.Width, f.grpMIN.Height)
+                                          f.grpMIN.DrawToBitmap(shown, New Rectangle(Point.Empty, shown.Size))
+                                          bulb = shown.GetPixel(118, 80)
                                           f.txtPipeRun.Text = "200"
                                           f.btnOK.PerformClick()
                                       End Sub)
@@ -85,6 +121,7 @@ Public Class BellowDesignTests
             Assert.Equal(200.0F, ATTR.PipeGrowthPipeRun)
             Assert.True(ATTR.Guide_Quantity > 0)
         End Using
+        Assert.NotEqual(Color.Black.ToArgb(), bulb.ToArgb())
     End Sub
 
     ' B6: Print EJMA Results prints the EJMA page (not the submittal) on the printer.
@@ -135,11 +172,22 @@ Public Class BellowDesignTests
         End Using
     End Sub
 
-    ' Runs print (a PrintDrawing), answers its print dialog and preview with OK, and returns the printed PDF's text.
+    ' Runs print (a PrintDrawing), answers its print dialog with OK, clicks the preview's Print button and returns the
+    ' printed PDF's text. A preview that the click leaves open fails the test.
     Private Shared Function Printed(print As Action) As String
         Dim before As String() = Directory.GetFiles(PrintedFolder)
         OnForm(Of Form)(Sub(f)
-                            OnForm(Of PrintPreviewDialog)(Sub(p) p.DialogResult = DialogResult.OK)
+                            OnForm(Of PrintPreviewDialog)(Sub(p)
+                                                              Dim bar As ToolBar = p.Controls.OfType(Of ToolBar)().Single()
+                                                              Dim button As Rectangle = bar.RectangleToScreen(bar.Buttons.Cast(Of ToolBarButton)().Single(Function(b) Equals(b.Tag, 0)).Rectangle)
+                                                              For i As Integer = 0 To 49
+                                                                  If i Mod 10 = 0 Then Xdotool("mousemove " & button.X + button.Width \ 2 & " " & button.Y + button.Height \ 2 & " click 1")
+                                                                  Application.DoEvents()
+                                                                  If p.DialogResult = DialogResult.OK Then Return
+                                                                  Threading.Thread.Sleep(100)
+                                                              Next
+                                                              Throw New Exception("The preview's Print button left it open.")
+                                                          End Sub)
                             f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                         End Sub, Function(f) f.GetType().Name = "DialogForm")
         print()

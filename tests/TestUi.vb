@@ -57,11 +57,11 @@ Friend Module TestUi
         timer.Start()
     End Sub
 
-    ' Answers the next file dialog (Mono's own dialog form) with path.
+    ' Answers the next file dialog (Mono's own dialog form) with path, or with Cancel when path is Nothing.
     Friend Sub OnFileDialog(path As String)
         OnForm(Of Form)(Sub(f)
-                            f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                            f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                            If path IsNot Nothing Then f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                            f.Controls.OfType(Of Button)().First(Function(b) If(path Is Nothing, b.Text = "Cancel", b.Text = "Save" OrElse b.Text = "Open")).PerformClick()
                         End Sub, Function(f) f.GetType().Name = "DialogForm")
     End Sub
 

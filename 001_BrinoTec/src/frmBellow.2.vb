@@ -170,10 +170,9 @@ Partial Public Class frmBellow
 		With Me.OpenFileDialog1
 			.Filter = "SelneNo XJ Sizer File|*.ebj"
 			.InitialDirectory = Application.ExecutablePath
-			.ShowDialog()
 
-			' FileName is empty when no file was chosen.
-			If .FileName <> String.Empty Then
+			' Cancel keeps the last FileName, so only OK opens a file.
+			If .ShowDialog() = DialogResult.OK Then
 				Dim sFilestream As IO.FileStream = New IO.FileStream(.FileName, IO.FileMode.Open)
 				' The array's upper bound is Length - 1, so it holds exactly Length bytes; an
 				' empty file gives a zero-length array and nothing is read.
@@ -213,10 +212,9 @@ Partial Public Class frmBellow
 			With Me.SaveFileDialog1
 				.Filter = "SelneNo XJ Sizer File|*.ebj"
 				.InitialDirectory = Application.ExecutablePath
-				.ShowDialog()
 				' An existing file is truncated and overwritten. Otherwise CreateNew makes it, and
-				' it throws if the file appears in the meantime.
-				If .FileName <> String.Empty Then
+				' it throws if the file appears in the meantime. Cancel writes nothing.
+				If .ShowDialog() = DialogResult.OK Then
 					Dim FileInfo As New IO.FileInfo(.FileName)
 					Dim FileStream As IO.FileStream
 					If FileInfo.Exists Then
@@ -835,9 +833,8 @@ Partial Public Class frmBellow
 		With Me.SaveFileDialog1
 			.Filter = "Drawing Exchange File|*.dxf"
 			.InitialDirectory = Application.ExecutablePath
-			.ShowDialog()
 
-			If .FileName <> String.Empty Then
+			If .ShowDialog() = DialogResult.OK Then
 				Dim bmp As New Bitmap(DocumentImageSize.Width, DocumentImageSize.Height)
 				' The bitmap exists only to give GenerateCAD a Graphics object. The DXF is written
 				' to the chosen file.

@@ -166,7 +166,6 @@ Partial Public Class frmBellow
                     txtPlies.Text = _CurrentBellow.Plies
                     txtCollarThickness.Text = _CurrentBellow.CollarThickness
                     txtCollarLength.Text = _CurrentBellow.CollarLength
-                    txtAxialExtension.Text = _CurrentBellow.AxialExtension
                 End If
 
                 ' Gaps, ID and BFL are written back in both modes.

@@ -423,6 +423,10 @@ Partial Public Class frmBellow
             PrintPreview.Document = docToPrint
             PrintPreview.WindowState = FormWindowState.Maximized
             PrintPreview.StartPosition = FormStartPosition.CenterScreen
+            ' Mono's preview has a ToolBar whose Print button (Tag 0) does not print: it closes the preview with OK.
+            For Each mBar As ToolBar In PrintPreview.Controls.OfType(Of ToolBar)()
+                AddHandler mBar.ButtonClick, Sub(s, e) If Equals(e.Button.Tag, 0) Then PrintPreview.DialogResult = DialogResult.OK
+            Next
 
             'Preview
             If PrintPreview.ShowDialog() = DialogResult.OK Then
@@ -530,12 +534,13 @@ Partial Public Class frmBellow
     End Sub
 
     ''' <summary>
-    ''' Below 300 wide the preview is cleared instead of drawn.
+    ''' Below 300 wide, or while the design has errors (the group is disabled), the preview is
+    ''' cleared instead of drawn.
     ''' </summary>
     Private Sub UpdateSubmittalDrawing()
 
         'Generate and draw preview image on the screen.
-        If grpSubmittal.Width > 300 Then
+        If grpSubmittal.Width > 300 And grpSubmittal.Enabled Then
             'Define Cavus
             Dim StampImage As Bitmap
             'define Drawing area

@@ -203,6 +203,8 @@ Public Class frmPipeGrowth2
         g.DrawString(strTemp, New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte)), Brushes.White, 0, -60, sf)
 
         mGrp.BackgroundImage = bmpMap
+        ' Mono's GroupBox paints its BackgroundImage only under a transparent BackColor.
+        mGrp.BackColor = Color.Transparent
 
     End Sub
 
