@@ -144,6 +144,9 @@ Public Class InternalModeTests
                                            End Sub)
                        m.btnOpenQuote.PerformClick()
                    End Sub)
+        ' Mono's finalizer lays out a quotation form left undisposed again, after its fonts are freed, and ends the program.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Assert.Equal({"QFLH000001", "Acme", "", shipDate.ToShortDateString(), "6", "Truck", "Tower A"}, shown)
         Dim quote As Quote = Da.GetQuotes("")(0)
         Assert.Equal({"2", "Tower B", CStr(shipDate), "6", "300"}, {CStr(quote.ShipToID), quote.ProjectTag, CStr(quote.DateShipped), CStr(quote.LeadTime), CStr(quote.TotalPrice)})
@@ -177,6 +180,31 @@ Public Class InternalModeTests
         Assert.Equal({"Dock 4"}, shipTos)
         Assert.Equal("5 Pier Rd", address)
         Assert.Equal(2, Da.GetShipTo("")(0).CustomerID)
+    End Sub
+
+    ' The grids' Delete: an item of the quote picked, then the other quote with its item; the database loses just those.
+    <Fact>
+    Public Sub GridDeleteRemovesTheQuoteItemOrTheQuote()
+        NewCustomer("Acme")
+        For Each tag As String In {"First", "Second"}
+            Dim quoteID As Integer = Da.CreateNewQuote(New Quote(0, 1, 0, Date.Now, Date.Now, 3, "", 0, tag, 0))
+            Da.CreateNewQuoteItem(New QuoteItem(0, quoteID, 0, tag & " bellows", "Product=Bellow", 2, 100, 5))
+            Da.CreateNewQuoteItem(New QuoteItem(0, quoteID, 0, tag & " guide", "Product=Bellow", 1, 10, 1))
+        Next
+        Dim items As String() = Nothing, quotes As String() = Nothing
+        InMainForm(Sub(m)
+                       PickRow(m.JrGrid1, 0)
+                       PickRow(m.JrGrid2, 0)
+                       m.JrGrid2.mnuDelete.PerformClick()
+                       items = m.JrGrid2.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
+                       PickRow(m.JrGrid1, 1)
+                       m.JrGrid1.mnuDelete.PerformClick()
+                       quotes = m.JrGrid1.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
+                   End Sub)
+        Assert.Equal({"2", "Second guide"}, items.Take(2).ToArray())
+        Assert.Equal({"QFLH000002", "Acme", "Second"}, quotes.Take(3).ToArray())
+        Assert.Equal({"Second guide"}, Da.GetQuoteItems("").Cast(Of QuoteItem)().Select(Function(i) i.ProductData).ToArray())
+        Assert.Equal(1, Da.GetQuotes("").Count)
     End Sub
 
     ' B16: a quotation's document link writes Preview\<QuoteNumber>.pdf, a page (its picture) for every four items, and

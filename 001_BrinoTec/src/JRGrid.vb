@@ -9,6 +9,7 @@ Public Class JRGrid
 
     Public Event RowSelected(ByVal RowNumber As Integer)
     Public Event RowSelectedDoubleClick(ByVal RowNumber As Integer)
+    Public Event RowSelectedDelete(ByVal RowNumber As Integer)
 
     Private _jrPreviousSelectedColumn As Integer
     Private _jrCurrentSelectedColumn As Integer
@@ -159,6 +160,10 @@ Public Class JRGrid
     Private Sub CustomButton_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Click
         ' Reports the row stored by the MouseDown that comes before the double-click (or the right-click's Edit).
         RaiseEvent RowSelectedDoubleClick(_jrCurrentSelectedRow)
+    End Sub
+    Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
+        ' Reports the row stored by the right-click's MouseDown, as Edit does.
+        RaiseEvent RowSelectedDelete(_jrCurrentSelectedRow)
     End Sub
     Private Sub SelectKeyColumnValue(ByVal mRow As Integer)
         ' A blank key column name gives "" as the key value.

@@ -94,15 +94,36 @@ Public Class MainForm
         btnOpenQuotationItem.Enabled = True
     End Sub
 
+    Private Sub JrGrid1_RowSelectedDelete(ByVal RowNumber As Integer) Handles JrGrid1.RowSelectedDelete
+        Dim mSQLDataAccessLayer As New BrinoTec.DataAccessLayer.SQLDataAccessLayer(CType(DBConnectionMode, DataAccessLayer.SQLDataAccessLayer.ConnectionMode))
+        mSQLDataAccessLayer.DeleteQuote(_QuoteCollection(RowNumber))
+        ' The reload empties the item grid of the deleted quote; nothing is selected afterwards.
+        LoadQuotations()
+        CurrentQuote = Nothing
+        CurrentQuoteItem = Nothing
+        btnOpenQuotationItem.Enabled = False
+    End Sub
+
+    Private Sub JrGrid2_RowSelectedDelete(ByVal RowNumber As Integer) Handles JrGrid2.RowSelectedDelete
+        Dim mSQLDataAccessLayer As New BrinoTec.DataAccessLayer.SQLDataAccessLayer(CType(DBConnectionMode, DataAccessLayer.SQLDataAccessLayer.ConnectionMode))
+        mSQLDataAccessLayer.DeleteQuoteItem(_QuoteItemCollection(RowNumber))
+        ' As after an item save, only the item grid is reloaded.
+        RefreshQuoteItemGrid(CurrentQuote.QuoteID)
+        CurrentQuoteItem = Nothing
+        btnOpenQuotationItem.Enabled = False
+    End Sub
+
     Private Sub mnuQuotes_Customers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuotes_Customers.Click
         Dim mCustomersForm As New frmCustomers
         mCustomersForm.ShowDialog(Me)
+        mCustomersForm.Dispose()
 
     End Sub
 
     Private Sub mnuQuotes_ShipTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuotes_ShipTo.Click
         Dim mShipToForm As New frmShipTos
         mShipToForm.ShowDialog(Me)
+        mShipToForm.Dispose()
 
     End Sub
 
@@ -123,6 +144,7 @@ Public Class MainForm
                 ' Selection is restored by row position, not by QuoteID.
                 JrGrid1.SelectRow(JrGrid1.jrCurrentSelectedRow)
             End If
+            mQuoteForm.Dispose()
         End If
     End Sub
     Private Sub OpenQuotationItemForm()
@@ -152,6 +174,7 @@ Public Class MainForm
                                 Case DialogResult.Cancel
 
                             End Select
+                            mBellowUserControl.Dispose()
                         Catch ex As Exception
 
                         End Try
@@ -237,6 +260,7 @@ Public Class MainForm
             mBellow = New Bellow
             mBellowForm.CurrentBellow = mBellow
             mBellowForm.ShowDialog(Me)
+            mBellowForm.Dispose()
             RefreshQuoteItemGrid(mSelectQuoteID)
 
         End If
@@ -246,6 +270,7 @@ Public Class MainForm
         Dim mSQLDataAccessLayer As New DataAccessLayer.SQLDataAccessLayer(CType(DBConnectionMode, DataAccessLayer.SQLDataAccessLayer.ConnectionMode))
         Dim mQuoteForm As New frmQuote
         mQuoteForm.ShowDialog(Me)
+        mQuoteForm.Dispose()
         ' The list is reloaded whatever the dialog returns.
         LoadQuotations()
     End Sub

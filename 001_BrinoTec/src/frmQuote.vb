@@ -166,6 +166,7 @@ Public Class frmQuote
         Dim NewShipTo As New frmShipTos
         NewShipTo.CurrentCustomer = _CurrentCustomer
         NewShipTo.ShowDialog(Me)
+        NewShipTo.Dispose()
         GenerateShipToCombo()
 
     End Sub
@@ -231,6 +232,7 @@ Public Class frmQuote
         c.ShowDialog(Me)
         _CurrentQuote.DateShipped = c.SelectedDate
         txtShipDate.Text = c.SelectedDate.ToShortDateString()
+        c.Dispose()
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked

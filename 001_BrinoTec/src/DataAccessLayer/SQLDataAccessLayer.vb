@@ -9,8 +9,8 @@ Public Class SQLDataAccessLayer
         _ConnectionMode = mConnectionMode
     End Sub
 
-    ' adds the text values as parameters @p0, @p1, ... in the order they appear in the command text
-    Private Sub AddTextParameters(ByVal mCommand As Common.DbCommand, ByVal ParamArray mValues() As String)
+    ' adds the values as parameters @p0, @p1, ... in the order they appear in the command text
+    Private Sub AddTextParameters(ByVal mCommand As Common.DbCommand, ByVal ParamArray mValues() As Object)
         Dim Counter As Integer
         For Counter = 0 To mValues.Length - 1
             Dim newParameter As Common.DbParameter = mCommand.CreateParameter()
@@ -308,6 +308,44 @@ Public Class SQLDataAccessLayer
             Return False
         End Try
 
+    End Function
+
+    Public Function DeleteQuoteItem(ByVal mQuoteItem As BusinessLogicLayer.QuoteItem) As Boolean
+        Return ExecuteStatements({mQuoteItem.QID, mQuoteItem.QItemID}, "DELETE FROM tblFLEXmaster_QuotationItems WHERE ((QuoteID=@p0) AND (QuoteItemID=@p1))")
+    End Function
+
+    ' the quote's items go with it
+    Public Function DeleteQuote(ByVal mQuote As BusinessLogicLayer.Quote) As Boolean
+        Return ExecuteStatements({mQuote.QuoteID}, "DELETE FROM tblFLEXmaster_QuotationItems WHERE (QuoteID=@p0)", "DELETE FROM tblFLEXmaster_Quotations WHERE (QuoteID=@p0)")
+    End Function
+
+    ' runs each statement with the values as its parameters @p0, @p1, ...
+    Private Function ExecuteStatements(ByVal mValues() As Object, ByVal ParamArray mStatements() As String) As Boolean
+        Dim U As New Utilities
+        Try
+            For Each mSQL As String In mStatements
+                If DBConnectionMode = 1 Then
+                    ' build the acces file path (with database name!)
+                    Dim AcessDBFullPath As String = AppDomain.CurrentDomain.BaseDirectory & "Data\FLEXmaster.mdb"
+                    Dim myACCESSConnection As OleDb.OleDbConnection = U.GetOpenedConnectionMSaccess(AcessDBFullPath)
+                    Dim myACCESSCommand As OleDb.OleDbCommand = New OleDb.OleDbCommand(mSQL, myACCESSConnection)
+                    AddTextParameters(myACCESSCommand, mValues)
+                    myACCESSConnection.Open()
+                    myACCESSCommand.ExecuteNonQuery()
+                    myACCESSConnection.Close()
+                Else
+                    Dim mySQLConnection As SqlClient.SqlConnection = U.GetOpenedConnectionSQL
+                    Dim cmdSQL As SqlClient.SqlCommand = New SqlClient.SqlCommand(mSQL, mySQLConnection)
+                    AddTextParameters(cmdSQL, mValues)
+                    mySQLConnection.Open()
+                    cmdSQL.ExecuteNonQuery()
+                    mySQLConnection.Close()
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
     Public Function GetCustomers(ByVal mWHERE As String) As BusinessLogicLayer.CustomerCollection
