@@ -8,8 +8,9 @@ function ShowObject(id) {
 }
 function OpenMenu(anchor) {
     var menu = document.getElementById('StandardOptionsMenu');
-    menu.style.left = (anchor.offsetLeft + 20) + 'px';
-    menu.style.top = anchor.offsetTop + 'px';
+    var box = anchor.getBoundingClientRect();
+    menu.style.left = (box.left + window.pageXOffset + 20) + 'px';
+    menu.style.top = (box.top + window.pageYOffset) + 'px';
     menu.style.display = 'block';
     anchor.onmouseout = function () { menu.style.display = 'none'; };
 }
