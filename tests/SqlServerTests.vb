@@ -26,7 +26,8 @@ Public Class SqlServerTests
     End Function
 
     ' B11-B13, Network mode: BrinoTec's data layer, pointed at the stand-in by the setting of its .config, saves a customer,
-    ' a quote and its item into the catalog made from Data/FLEXmaster.sql, updates the quote and lists both back.
+    ' a quote and its item into the catalog made from Data/FLEXmaster.sql, updates the quote, lists both back and deletes
+    ' them (the grids' Delete).
     <Fact>
     Public Sub BrinoTecNetworkModeSavesAndListsQuotesInTheStandIn()
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "FLEXmaster.sql"), Path.Combine(Folder, "FLEXmaster.sql"))
@@ -35,7 +36,7 @@ Public Class SqlServerTests
         Dim domain As AppDomain = AppDomain.CreateDomain("BrinoTec", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
         Try
             Dim program As NetworkMode = CType(domain.CreateInstanceAndUnwrap(GetType(NetworkMode).Assembly.FullName, GetType(NetworkMode).FullName), NetworkMode)
-            Assert.Equal({"1", "QFLH000001", "Acme", "Air", "1250.5", Date.Today.AddDays(14).ToShortDateString(), "1", "1", "Size=4|Plies=2", "625.25"}, program.SaveAndList())
+            Assert.Equal({"1", "QFLH000001", "Acme", "Air", "1250.5", Date.Today.AddDays(14).ToShortDateString(), "1", "1", "Size=4|Plies=2", "625.25", "0 items", "0 quotes"}, program.SaveAndList())
         Finally
             AppDomain.Unload(domain)
         End Try
@@ -55,8 +56,11 @@ Public Class SqlServerTests
             data.UpdateQuote(New BrinoTec.BusinessLogicLayer.Quote(quoteID, customerID, 0, Date.Now, shipped, 3, "Air", 1250.5F, "Tag-1", 1))
             Dim quote As BrinoTec.BusinessLogicLayer.Quote = data.GetQuotes("")(0)
             Dim item As BrinoTec.BusinessLogicLayer.QuoteItem = data.GetQuoteItems(" WHERE (QuoteID=" & quoteID & ")")(0)
+            data.DeleteQuoteItem(item)
+            Dim itemsLeft As Integer = data.GetQuoteItems("").Count
+            data.DeleteQuote(quote)
             Return {CStr(quote.QuoteID), quote.QuoteNumber, quote.CustomerName, quote.ShipVIA, CStr(quote.TotalPrice), quote.DateShipped.ToShortDateString(),
-                    CStr(quote.Revision), CStr(item.Item), item.ProductProperties, CStr(item.Price)}
+                    CStr(quote.Revision), CStr(item.Item), item.ProductProperties, CStr(item.Price), itemsLeft & " items", data.GetQuotes("").Count & " quotes"}
         End Function
     End Class
 End Class

@@ -90,7 +90,7 @@ Module SqlServer
     End Function
 
     ' sp_executesql as a parameterised SqlCommand sends it: the statement, the declarations, then each named value
-    ' (nvarchar, the type of every value the callers pass).
+    ' (nvarchar or int, the types of the values the callers pass).
     Private Sub Rpc(ByVal db As SqliteConnection, ByVal m() As Byte, ByVal o As BinaryWriter)
         Dim r As New BinaryReader(New MemoryStream(m))
         r.ReadBytes(r.ReadInt32() - 4)
@@ -100,7 +100,15 @@ Module SqlServer
         While r.BaseStream.Position < m.Length
             Dim name As String = Encoding.Unicode.GetString(r.ReadBytes(r.ReadByte() * 2))
             r.ReadByte()
-            If r.ReadByte() <> &HE7 Then Throw New NotSupportedException("parameter type")
+            Dim type As Byte = r.ReadByte()
+            If type = &H26 Then ' intn: its size, then the value's length (0 for NULL) and bytes
+                r.ReadByte()
+                Dim bytes() As Byte = r.ReadBytes(r.ReadByte())
+                values(name) = If(bytes.Length = 0, DBNull.Value, If(bytes.Length = 8, CObj(BitConverter.ToInt64(bytes, 0)), CObj(BitConverter.ToInt32(bytes, 0))))
+                index += 1
+                Continue While
+            End If
+            If type <> &HE7 Then Throw New NotSupportedException("parameter type")
             Dim max As Integer = r.ReadUInt16(), value As New MemoryStream
             r.ReadBytes(5)
             If max < &HFFFF Then
