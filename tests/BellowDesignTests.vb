@@ -30,8 +30,14 @@ Public Class BellowDesignTests
     <Fact>
     Public Sub SizingGivesTheSpecGeometryAndTheEjmaResults()
         Using frm As frmBellow = Design("6", "150", "1")
-            frm.Activate()
-            frm.txtAxialExtension.Focus()
+            ' SendKeys types into the window that the window manager has made active: wait for it and the box's focus
+            For i As Integer = 1 To 100
+                If Form.ActiveForm Is frm AndAlso frm.txtAxialExtension.Focused Then Exit For
+                If i Mod 10 = 1 Then frm.Activate() : frm.txtAxialExtension.Focus()
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(Form.ActiveForm Is frm AndAlso frm.txtAxialExtension.Focused, "Bellow Design never became the active window with Axial Extension focused")
             frm.txtAxialExtension.SelectAll()
             SendKeys.SendWait("0.25")
             Assert.Equal("0.25", frm.txtAxialExtension.Text)
