@@ -31,13 +31,11 @@ Public Class BellowDesignTests
     Public Sub SizingGivesTheSpecGeometryAndTheEjmaResults()
         Using frm As frmBellow = Design("6", "150", "1")
             ' SendKeys types into the window that the window manager has made active: wait for it and the box's focus
-            For i As Integer = 1 To 100
-                If Form.ActiveForm Is frm AndAlso frm.txtAxialExtension.Focused Then Exit For
-                If i Mod 10 = 1 Then frm.Activate() : frm.txtAxialExtension.Focus()
-                Application.DoEvents()
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.True(Form.ActiveForm Is frm AndAlso frm.txtAxialExtension.Focused, "Bellow Design never became the active window with Axial Extension focused")
+            WaitUntil(Function() Form.ActiveForm Is frm AndAlso frm.txtAxialExtension.Focused,
+                      Sub()
+                          frm.Activate()
+                          frm.txtAxialExtension.Focus()
+                      End Sub, 10, "Bellow Design never became the active window with Axial Extension focused")
             frm.txtAxialExtension.SelectAll()
             SendKeys.SendWait("0.25")
             Assert.Equal("0.25", frm.txtAxialExtension.Text)
@@ -186,13 +184,8 @@ Public Class BellowDesignTests
                             OnForm(Of PrintPreviewDialog)(Sub(p)
                                                               Dim bar As ToolBar = p.Controls.OfType(Of ToolBar)().Single()
                                                               Dim button As Rectangle = bar.RectangleToScreen(bar.Buttons.Cast(Of ToolBarButton)().Single(Function(b) Equals(b.Tag, 0)).Rectangle)
-                                                              For i As Integer = 0 To 49
-                                                                  If i Mod 10 = 0 Then Xdotool("mousemove " & button.X + button.Width \ 2 & " " & button.Y + button.Height \ 2 & " click 1")
-                                                                  Application.DoEvents()
-                                                                  If p.DialogResult = DialogResult.OK Then Return
-                                                                  Threading.Thread.Sleep(100)
-                                                              Next
-                                                              Throw New Exception("The preview's Print button left it open.")
+                                                              WaitUntil(Function() p.DialogResult = DialogResult.OK, Sub() Xdotool("mousemove " & button.X + button.Width \ 2 & " " & button.Y + button.Height \ 2 & " click 1"),
+                                                                        5, "The preview's Print button left it open.")
                                                           End Sub)
                             f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                         End Sub, Function(f) f.GetType().Name = "DialogForm")

@@ -37,6 +37,17 @@ Friend Module TestUi
         Return Output("pdfimages", "-list """ & pdf & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2).Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(0)).ToArray()
     End Function
 
+    ' Pumps the forms' messages until done, doing again every second (first at once); fails with message after seconds.
+    Friend Sub WaitUntil(done As Func(Of Boolean), again As Action, seconds As Integer, message As String)
+        For i As Integer = 0 To seconds * 10 - 1
+            If i Mod 10 = 0 Then again()
+            Application.DoEvents()
+            If done() Then Return
+            Threading.Thread.Sleep(100)
+        Next
+        Throw New Exception(message)
+    End Sub
+
     Private Failure As Exception
 
     ' Runs work on the first open form of type T (that fits) once it shows, e.g. inside a ShowDialog that the
