@@ -538,6 +538,7 @@ Public Class Bellow
         If mProductProperties.Item("PipeSize") <> "" Then
             ' * Pipe Nominal Size
             _NominalPipeID = _ProductProperties.Item("PipeSize")
+            _NominalPipeOD = GetNominalPipeOD(_NominalPipeID)
         Else
             bOK = False
         End If
@@ -1728,6 +1729,13 @@ Public Class Bellow
                 If OptionsFlotFlange = True Then
                     mEndFitting1Code = "ERROR"
                 End If
+            Case "FF300"
+                _Fitting1Description = "300#FF"
+                _Fitting1TypeEx = "300FF"
+                mEndFitting1Code = "FL30FF"
+                If OptionsFlotFlange = True Then
+                    mEndFitting1Code = "ERROR"
+                End If
             Case "FF150"
                 _Fitting1Description = "150#FF"
                 _Fitting1TypeEx = "150FF"
@@ -1762,6 +1770,10 @@ Public Class Bellow
                 _Fitting2Description = "300#RF"
                 _Fitting2TypeEx = "300RF"
                 mEndFitting2Code = "-FL30RF"
+            Case "FF300"
+                _Fitting2Description = "300#FF"
+                _Fitting2TypeEx = "300FF"
+                mEndFitting2Code = "-FL30FF"
             Case "FF150"
                 _Fitting2Description = "150#FF"
                 _Fitting2TypeEx = "150FF"
@@ -2842,14 +2854,12 @@ Public Class Bellow
         ' OptionsLinerSheetThickness
         OptionsLinerSheetThickness = 0
 
-        ' The bands leave gaps between them. An OD such as 10.75 matches no case and keeps 0, and
-        ' the scaling below leaves 0 at 0. The result goes to the public
-        ' OptionsLinerSheetThickness, so that field is only current after a drawing with the liner
-        ' option on.
+        ' The result goes to the public OptionsLinerSheetThickness, so that field is only current
+        ' after a drawing with the liner option on.
         Select Case _NominalPipeOD
             Case 0 To 3
                 OptionsLinerSheetThickness = 0.024
-            Case 3.5 To 10
+            Case 3 To 12
                 OptionsLinerSheetThickness = 0.036
             Case 12 To 24
                 OptionsLinerSheetThickness = 0.048
