@@ -123,6 +123,7 @@ Public Class Part_Flange
         Dim SQLWhere As String = " WHERE ((NominalPipeID = '" & mNomPipeDia & "') AND (FlangeType = '" & mFlangeType_Temp & "'))"
         Dim fexSQL As String = SQLString & SQLWhere
 
+        dsReturnDS = Utility.GetDataSetMSaccess(AppDomain.CurrentDomain.BaseDirectory & Globals.db_FLEXmaster, fexSQL)
         dtReturnDT = dsReturnDS.Tables(0)
 
         'Check if the returned record is empty or not (have record or not)
@@ -775,6 +776,7 @@ Public Class Part_Lug
 
         Dim fexSQL As String = SQLString & SQLWhere
 
+        dsReturnDS = Utility.GetDataSetMSaccess(AppDomain.CurrentDomain.BaseDirectory & Globals.db_FLEXmaster, fexSQL)
         dtReturnDT = dsReturnDS.Tables(0)
 
         'Check if the returned record is empty or not (have record or not)

@@ -19,3 +19,12 @@ CREATE TABLE tblFLEXmaster_Quotations (
 CREATE TABLE tblFLEXmaster_QuotationItems (
     QuoteItemID INTEGER PRIMARY KEY AUTOINCREMENT,
     QuoteID INT, Item INT, ProductData TEXT, ProductProperties TEXT, Quantity INT, Price REAL, Weight REAL);
+
+-- The dimensions that Part_Flange and Part_Lug read when they are built from the database.
+CREATE TABLE tblFLEXmaster_SlipOnFlanges (
+    NominalPipeID TEXT, FlangeType TEXT, Dim_O REAL, Dim_Q REAL, Dim_R REAL, Dim_X REAL, Dim_Y REAL, Dim_W REAL,
+    Dim_NumOfHoles INT, Dim_DiaOfHole REAL, Dim_DiaOfBoltCirc REAL);
+
+CREATE TABLE tblFLEXmaster_Lugs (
+    NominalPipeID TEXT, LUG_WD REAL, LUG_HT REAL, LUG_TH REAL, LUG_HOLE_DIA REAL, LUG_HOLE_DIS REAL, LUG_ROD_DIA REAL,
+    LUG_ROD_DIA_FRA TEXT);
