@@ -264,16 +264,20 @@ Public Class InternalModeTests
     End Sub
 
     ' New Quotation Item designs a bellows in frmBellow and saves it as an item of the quote picked; the item grid's
-    ' Edit opens it again in frmBellow, whose Save updates it. (Item IDs start past 32767, the largest Short.)
+    ' Edit opens it again in frmBellow, whose Save updates it. (Item IDs start past 32767, the largest Short.) An
+    ' empty quantity is named and stores nothing.
     <Fact>
     Public Sub QuotationItemsAreMadeInFrmBellowAndEdited()
         NewCustomer("Acme")
         Da.CreateNewQuote(New Quote(0, 1, 0, Date.Now, Date.Now, 3, "", 0, "Tower A", 0))
-        Dim added As String() = Nothing, edited As String() = Nothing, shown As String() = Nothing
+        Dim added As String() = Nothing, edited As String() = Nothing, shown As String() = Nothing, noQuantity As String = Nothing
         InMainForm(Sub(m)
                        PickRow(m.JrGrid1, 0)
                        OnForm(Of frmBellow)(Sub(f)
                                                 Design(f)
+                                                f.txtQuantity.Text = ""
+                                                f.btnOK.PerformClick()
+                                                noQuantity = f.lblValidation.Text
                                                 f.txtQuantity.Text = "2"
                                                 f.txtPrice.Text = "1500"
                                                 f.btnOK.PerformClick()
@@ -289,6 +293,7 @@ Public Class InternalModeTests
                        m.JrGrid2.mnuEdit.PerformClick()
                        edited = m.JrGrid2.Panel1.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
                    End Sub)
+        Assert.Contains("* Invalid Quantity, Price or Weight Value.", noQuantity)
         Assert.Equal({"1", "XJSPECIAL 6"" x 8.27"" SS XJ", "2", "1500"}, {added(0), added(1).Split(vbLf(0))(0), added(2), added(3)})
         Assert.Equal({"6", "150", "Stainless Steel 304", "2", "1500"}, shown)
         Assert.Equal("1750", edited(3))

@@ -237,7 +237,12 @@ Partial Public Class frmBellow
 			modMain.CurrentQuoteItem.ProductData = GetProductDescription(_CurrentBellow)
 			modMain.CurrentQuoteItem.ProductProperties = _CurrentBellow.ProductProperties.PropertyCollection
 			' CInt and CSng throw on empty or non-numeric text, so the quantity, price and weight
-			' boxes must hold numbers before OK.
+			' boxes must hold numbers before the item is stored.
+			If Not (IsNumeric(Me.txtQuantity.Text) And IsNumeric(Me.txtPrice.Text) And IsNumeric(Me.txtWeight.Text)) Then
+				lblValidation.Text &= "* Invalid Quantity, Price or Weight Value." & Chr(10)
+				SetPreviewImage()
+				Exit Sub
+			End If
 			modMain.CurrentQuoteItem.Quantity = CInt(Me.txtQuantity.Text)
 			modMain.CurrentQuoteItem.Price = CSng(Me.txtPrice.Text)
 			modMain.CurrentQuoteItem.Weight = CSng(Me.txtWeight.Text)
