@@ -464,7 +464,7 @@ Partial Public Class MAXPAD10
                     Call Transf_BALLOON(EntityCollection(EntityPos).Entity.code1, LineColor, EntityCollection(EntityPos).Entity.code40,
                                     EntityCollection(EntityPos).Entity.code10x, EntityCollection(EntityPos).Entity.code10y, EntityCollection(EntityPos).Entity.code11x, EntityCollection(EntityPos).Entity.code11y, F)
                 Case "P"
-                    Call Transf_PLINE(TempEntity.code1, TempEntity.code70, LineColor, LayerLType, F)
+                    Call Transf_PLINE(EntityCollection(EntityPos).Entity.code1, EntityCollection(EntityPos).Entity.code70, LineColor, LayerLType, F)
                 Case "WELD"
                     Call Transf_WELD(EntityCollection(EntityPos).Entity.code1, EntityCollection(EntityPos).Entity.code71, LineColor, EntityCollection(EntityPos).Entity.code40,
                                      EntityCollection(EntityPos).Entity.code10x, EntityCollection(EntityPos).Entity.code10y, EntityCollection(EntityPos).Entity.code11x, EntityCollection(EntityPos).Entity.code11y, F)

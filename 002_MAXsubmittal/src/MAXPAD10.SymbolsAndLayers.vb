@@ -387,7 +387,7 @@ Partial Public Class MAXPAD10
 
     End Function
 
-    Private Function mxGetLayerCol(ByVal layname, ByVal LAYID, ByVal LAYcolor, ByVal LAYltype)
+    Private Function mxGetLayerCol(ByVal layname, ByRef LAYID, ByRef LAYcolor, ByRef LAYltype)
         Dim lcounter As Integer
         ' Index 0 is not searched, and the first match wins when names repeat.
         For lcounter = 1 To UBound(LayersCol)
