@@ -19,7 +19,7 @@ Public Class SiteTests
     End Sub
 
     ' On Page0: the submittal drawing of a new project is a GIF under imgpreview/, linked through the image viewer
-    ' of this site.
+    ' of this site. A suction pressure that is not a number is 0 psig.
     <Fact>
     Public Sub Page0SubmittalIsAPreviewImageOfItsOwnProject()
         Dim site As SiteBrowser = SiteBrowser.Sized("Default.aspx", "ctlPage0")
@@ -28,10 +28,13 @@ Public Class SiteTests
         Dim link As Match = Regex.Match(site.Page, "openWindow\(&#39;" & SiteBrowser.Address & "Pages/ImageViewerSM\.aspx\?ImageName=SubmittalPreview_([1-9]\d*)_\.gif&#39;")
         Assert.True(link.Success)
         Assert.Equal("image/gif", SiteBrowser.Fetch("imgpreview/SubmittalPreview_" & link.Groups(1).Value & "_.gif"))
+        site.Post(Nothing, "CreateSubmittal", "x", "txtSuctionPressure", "none")
+        Assert.Contains(link.Value, site.Page)
     End Sub
 
     ' On Page1: the submittal prices the package (a checked controller option too) and lists its parts; the host
-    ' page hands the project back to the next visit through the cookie.
+    ' page hands the project back to the next visit through the cookie. An empty suction pressure is 0 psig, and a
+    ' changed voltage drops the submittal made before it, with its price.
     <Fact>
     Public Sub Page1SubmittalIsPricedWithItsBillOfMaterials()
         Dim site As SiteBrowser = SiteBrowser.Sized("Booster.aspx", "ctlPage1")
@@ -51,8 +54,13 @@ Public Class SiteTests
         site.Open("Booster.aspx")
         site.Post("lstSystemFlow", "lstSystemFlow", "150 gpm")
         site.Post("lstSystemPressure", "lstSystemPressure", "50 psig")
-        site.Post(Nothing, "CreateSubmittal", "x")
+        site.Post(Nothing, "CreateSubmittal", "x", "txtSuctionPressure", "")
         Assert.Contains(pdf, site.Page)
+        site.Post("lstVoltage", "lstVoltage", "208/3/60")
+        site.Post(Nothing, "CreateShopDrawings", "x")
+        Assert.Contains("SubmittalBaseAssembly_", site.Page)
+        Assert.DoesNotContain(pdf, site.Page)
+        Assert.DoesNotContain("Total Package List Price", site.Page)
     End Sub
 
     ' The shop drawings of the project: suction header, discharge header and base assembly, each linked, with

@@ -111,6 +111,11 @@ Public Class Page0
         End Get
         Set(ByVal Value As Boolean)
             ViewState("ValidSelection") = Value
+            ' The drawings made for a selection that no longer holds are dropped with it.
+            If Not Value Then
+                SubmittalDrawingGenerated = False
+                ShopDrawingsGenerated = False
+            End If
         End Set
     End Property
 
@@ -385,8 +390,8 @@ Public Class Page0
         ' IIf evaluates both arguments. An empty stored flow becomes 0.
         BRAMELIX.pbInfo.SystemRatedFlow = IIf(cbm_FlowValue = String.Empty, 0, cbm_FlowValue)
         BRAMELIX.pbInfo.SystemRatedPresure = IIf(cbm_PressureValue = String.Empty, 0, cbm_PressureValue)
-        ' An empty or non-numeric suction pressure throws here, before anything is generated.
-        BRAMELIX.pbInfo.SystemSuctionPresure = CType(txtSuctionPressure.Text, Integer)
+        ' An empty or non-numeric suction pressure becomes 0.
+        BRAMELIX.pbInfo.SystemSuctionPresure = CType(IIf(IsNumeric(txtSuctionPressure.Text), txtSuctionPressure.Text, 0), Integer)
         If chkEqualSplit.Checked = True Then
             BRAMELIX.pbInfo.PumpSplit = "33-33-33"
         Else
@@ -461,7 +466,7 @@ Public Class Page0
         mPBsystem.pbInfo.PackageType = iPackageType
         mPBsystem.pbInfo.SystemRatedFlow = IIf(cbm_FlowValue = String.Empty, 0, cbm_FlowValue)
         mPBsystem.pbInfo.SystemRatedPresure = IIf(cbm_PressureValue = String.Empty, 0, cbm_PressureValue)
-        mPBsystem.pbInfo.SystemSuctionPresure = CType(txtSuctionPressure.Text, Integer)
+        mPBsystem.pbInfo.SystemSuctionPresure = CType(IIf(IsNumeric(txtSuctionPressure.Text), txtSuctionPressure.Text, 0), Integer)
         If chkEqualSplit.Checked = True Then
             mPBsystem.pbInfo.PumpSplit = "33-33-33"
         Else
@@ -632,7 +637,7 @@ Public Class Page0
             cbm_PressureValue = mPBsystem.pbInfo.SystemRatedPresure.ToString
         End If
         'preserving the suction pressure, insert into property bag
-        If txtSuctionPressure.Text <> "" Then
+        If IsNumeric(txtSuctionPressure.Text) Then
             mPBsystem.pbInfo.SystemSuctionPresure = CType(txtSuctionPressure.Text, Integer)
             SuctionPressureValue = txtSuctionPressure.Text
         End If

@@ -61,7 +61,8 @@ Public Class Page1
 
     ''' <summary>
     ''' False unless stored. Only InsertAssemblies and InsertShopDrawings set it True, and every
-    ''' selection handler resets it. Page_PreRender shows previews only while it is True.
+    ''' selection handler resets it, with the generated flags. Page_PreRender shows previews only
+    ''' while it is True.
     ''' </summary>
     Public Property ValidSelection() As Boolean
         Get
@@ -73,6 +74,11 @@ Public Class Page1
         End Get
         Set(ByVal Value As Boolean)
             ViewState("ValidSelection") = Value
+            ' The drawings made for a selection that no longer holds are dropped with it.
+            If Not Value Then
+                SubmittalDrawingGenerated = False
+                ShopDrawingsGenerated = False
+            End If
         End Set
     End Property
 
@@ -396,9 +402,8 @@ Public Class Page1
         ' An empty flow or pressure becomes 0. A non-numeric value throws InvalidCastException.
         objPBSystem.pbInfo.SystemRatedFlow = CInt(IIf(cbm_FlowValue = String.Empty, 0, cbm_FlowValue))
         objPBSystem.pbInfo.SystemRatedPresure = CInt(IIf(cbm_PressureValue = String.Empty, 0, cbm_PressureValue))
-        ' Unlike flow and pressure, the suction text is converted with no empty check, so an empty
-        ' or non-numeric entry makes CInt throw here.
-        objPBSystem.pbInfo.SystemSuctionPresure = CInt(Me.txtSuctionPressure.Text)
+        ' An empty or non-numeric suction pressure becomes 0 too.
+        objPBSystem.pbInfo.SystemSuctionPresure = CInt(IIf(IsNumeric(Me.txtSuctionPressure.Text), Me.txtSuctionPressure.Text, 0))
         ' The same split string is used in all three places that build a BRAMELIX, so sizing agrees
         ' between pricing, shop drawings and the page display.
         objPBSystem.pbInfo.PumpSplit = "20-40-40"
@@ -500,7 +505,7 @@ Public Class Page1
         objPBSystem.pbInfo.PackageType = intPackageType
         objPBSystem.pbInfo.SystemRatedFlow = CInt(IIf(cbm_FlowValue = String.Empty, 0, cbm_FlowValue))
         objPBSystem.pbInfo.SystemRatedPresure = CInt(IIf(cbm_PressureValue = String.Empty, 0, cbm_PressureValue))
-        objPBSystem.pbInfo.SystemSuctionPresure = CInt(Me.txtSuctionPressure.Text)
+        objPBSystem.pbInfo.SystemSuctionPresure = CInt(IIf(IsNumeric(Me.txtSuctionPressure.Text), Me.txtSuctionPressure.Text, 0))
         objPBSystem.pbInfo.PumpSplit = "20-40-40"
         objPBSystem.pbInfo.PumpLead.PumpType = cbm_PumpModelValue
         objPBSystem.pbInfo.PumpLead.PumpMotorEnclosure = MotorEnclosure
@@ -636,8 +641,8 @@ Public Class Page1
         End If
 
         'Check suction pressure value
-        If Not Me.txtSuctionPressure.Text = "" Then
-            ' When the box is empty, SystemSuctionPresure is not assigned here.
+        If IsNumeric(Me.txtSuctionPressure.Text) Then
+            ' When the box is empty or not a number, SystemSuctionPresure is not assigned here.
             objPBSystem.pbInfo.SystemSuctionPresure = CInt(Me.txtSuctionPressure.Text)
             SuctionPressureValue = Me.txtSuctionPressure.Text
         End If
