@@ -75,7 +75,8 @@ Public Class XJsizerTests
     End Sub
 
     ' An update on the service is offered; Skip and Exit leave it alone, Install downloads it (70 000 bytes
-    ' in three chunks), replaces the file (the old one backed up) and moves the header to History.
+    ' in three chunks), replaces the file (the old one backed up) and moves the header to History. An update whose
+    ' first file is missing reports it although its next file comes.
     <Fact>
     Public Sub InstallsAnUpdate()
         Register()
@@ -93,6 +94,9 @@ Public Class XJsizerTests
             Assert.Equal("old", File.ReadAllText(Bin & "Updates/Backup/xjtest.txt"))
             Assert.True(File.Exists(Bin & "Updates/History/xjtest.xml"))
             Assert.False(File.Exists(Bin & "Updates/Headers/xjtest.xml"))
+            Dim twoFiles As New UpdateProperty With {.Actions = {New UpdateAction With {.Action = "1", .FromFileName = "gone.bin"},
+                                                                 New UpdateAction With {.Action = "1", .FromFileName = "xjtest.xml.bin"}}}
+            Assert.Equal("File does not exists.", New ServiceLogicLayer.ServerUtilities().DownloadUpdateFilesFromServer(twoFiles))
         Finally
             Offer("xjtest.xml", Nothing)
         End Try

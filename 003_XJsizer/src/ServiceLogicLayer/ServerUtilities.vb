@@ -131,18 +131,20 @@ Public Class ServerUtilities
                     'Download new files.
                     If InStr(strFileAlreadyCopied, UpdateActionArray(i).FromFileName, CompareMethod.Text) = 0 Then
                         strFileAlreadyCopied &= "|" & UpdateActionArray(i).FromFileName
-                        errReturnString = DownloadBytesFromServer(UpdateActionArray(i).FromFileName, pathWebFiles, LocalUtilityObject.pathLocalFiles)
-                        If "Download Canceled." = errReturnString Then
-                            DownloadUpdateFilesFromServer = errReturnString
+                        Dim fileError As String = DownloadBytesFromServer(UpdateActionArray(i).FromFileName, pathWebFiles, LocalUtilityObject.pathLocalFiles)
+                        If "Download Canceled." = fileError Then
+                            DownloadUpdateFilesFromServer = fileError
                             Exit Function
                         End If
+                        ' The first failure is kept, so a later file that comes does not hide it.
+                        If errReturnString = "" Then errReturnString = fileError
                     End If
                 End If
             Next
             If errReturnString = "" Then
                 DownloadUpdateFilesFromServer = ""
             Else
-                'Return properties of last file downloaded.
+                'Return the error of the first file that failed.
                 DownloadUpdateFilesFromServer = errReturnString
             End If
         Catch e As Exception
