@@ -208,13 +208,9 @@ Partial Public Class frmBellow
                                 Case Is <= 1
                                     ATTR.Guide_Spacing_N = 0
                                 Case Else
-                                    ' Only the whole part before the decimal point is added; the
-                                    ' fraction of a spacing adds no guide.
-                                    If (IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf("."c) > 0) Then
-                                        ATTR.Guide_Quantity = ATTR.Guide_Quantity + 2 * CInt(IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(0, IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf("."c)))
-                                    Else
-                                        ATTR.Guide_Quantity = ATTR.Guide_Quantity + 2 * CInt(IntermediateSpacings)
-                                    End If
+                                    ' Only the whole part is added; the fraction of a spacing adds
+                                    ' no guide.
+                                    ATTR.Guide_Quantity = ATTR.Guide_Quantity + 2 * CInt(Fix(IntermediateSpacings))
                                     ATTR.Guide_Spacing_N = w1_1
                             End Select
                     End Select
@@ -244,11 +240,7 @@ Partial Public Class frmBellow
                                 Case Is <= 1
                                     ATTR.Guide_Spacing_N = 0
                                 Case Else
-                                    If (IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf("."c) > 0) Then
-                                        ATTR.Guide_Quantity = ATTR.Guide_Quantity + CInt(IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).Substring(0, IntermediateSpacings.ToString(System.Globalization.CultureInfo.InvariantCulture).IndexOf("."c)))
-                                    Else
-                                        ATTR.Guide_Quantity = ATTR.Guide_Quantity + CInt(IntermediateSpacings)
-                                    End If
+                                    ATTR.Guide_Quantity = ATTR.Guide_Quantity + CInt(Fix(IntermediateSpacings))
                                     ATTR.Guide_Spacing_N = w1_1
                             End Select
                     End Select
