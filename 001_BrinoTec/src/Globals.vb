@@ -302,7 +302,7 @@ Public Class Globals
         Dim FirstTick As Long = Date.Now.Ticks \ TimeSpan.TicksPerMillisecond
         ' Both ticks come from the full date and time in milliseconds, so they keep rising past
         ' midnight. For a 500 ms wait started at T, the loop runs until the clock passes T + 500.
-        Dim SecondTick As Long = Date.Now.Ticks \ TimeSpan.TicksPerMillisecond + mMilisecondsToStop
+        Dim SecondTick As Long = FirstTick + mMilisecondsToStop
 
         ' The test runs before each pass, so a negative wait returns at once. A zero wait still
         ' loops until the clock moves forward.
